@@ -1,5 +1,5 @@
 Imports ElreNix.DalbedexFuncClass
-Imports XmlClass.CommonClass
+Imports CsBill.CsBillCommonClass
 Imports System.Data.SqlClient
 Imports CsBill
 
@@ -63,12 +63,12 @@ Public Class dlgNouka
     End Sub
 
     Private Sub DataInit(ByVal sFlag As ElreNix.DalbedexFuncClass.ClearState)
-        ' Steps follow the enum's order. A state at or below Data also resets the name, and one at
-        ' or below List empties the rows.
-        If sFlag <= ElreNix.DalbedexFuncClass.ClearState.Data Then
+        ' Steps follow the enum's order. A state at or below Param also resets the name, and one at
+        ' or below Data empties the rows.
+        If sFlag <= ElreNix.DalbedexFuncClass.ClearState.Param Then
             ParamName = ""
         End If
-        If sFlag <= ElreNix.DalbedexFuncClass.ClearState.List Then
+        If sFlag <= ElreNix.DalbedexFuncClass.ClearState.Data Then
             getFlag = False
             LDGV.GridSuspend()
             With DS.Tables(0)

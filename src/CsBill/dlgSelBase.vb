@@ -85,7 +85,7 @@ Public Class dlgSelBase
     End Sub
     Protected Overrides Sub OnShown(ByVal e As EventArgs)
         If Me.DesignMode = False Then
-            MesLogPut(RetCode.Information, "Start..", "", "開始")
+            MesLogPut(RetCode.Success, "Start..", "", "開始")
             ButtonCancel.Focus()
             ' Runs once after load, so only controls present at first show get Enter handlers.
             SetEnterEvent(Me)
@@ -101,7 +101,7 @@ Public Class dlgSelBase
     End Sub
     Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
         If Me.DesignMode = False Then
-            MesLogPut(RetCode.Information, "End..", "", "終了")
+            MesLogPut(RetCode.Success, "End..", "", "終了")
         End If
         ' Runs on every close path, including the title-bar X, so the caller sees OK only when a
         ' row was picked and Cancel otherwise.

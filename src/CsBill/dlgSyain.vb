@@ -57,9 +57,9 @@ Public Class dlgSyain
     End Sub
 
     Private Sub DataInit(ByVal sFlag As ElreNix.DalbedexFuncClass.ClearState)
-        ' Lower ClearState values clear more. A value at or below Filter also resets the name, and
+        ' Lower ClearState values clear more. A value at or below Param also resets the name, and
         ' one at or below Data empties the table.
-        If sFlag <= ElreNix.DalbedexFuncClass.ClearState.Filter Then
+        If sFlag <= ElreNix.DalbedexFuncClass.ClearState.Param Then
             ' フィルタ初期化
             ParamName = ""
         End If

@@ -329,9 +329,9 @@ Public Class frmKozaInfo
     ''' </summary>
     ''' <param name="kub">クリア区分</param>
     Private Sub InitData(ByVal kub As ElreNix.DalbedexFuncClass.ClearState)
-        ' Lower ClearState levels clear more. At Condition or below the date range resets, and at
+        ' Lower ClearState levels clear more. At Param or below the date range resets, and at
         ' Data or below the list and grid are emptied.
-        If kub <= ElreNix.DalbedexFuncClass.ClearState.Condition Then
+        If kub <= ElreNix.DalbedexFuncClass.ClearState.Param Then
             ' Setting through the property also blanks the pickers.
             ParamDay(ENUM_HANI.Kaisi) = Date.MinValue
             ParamDay(ENUM_HANI.Syuryo) = Date.MaxValue

@@ -156,10 +156,10 @@ Public Class frmKozaMeisai
     Private Sub InitData(ByVal kub As ElreNix.DalbedexFuncClass.ClearState)
         ' Each block runs when kub is at or below its level, so the ClearState ordering decides
         ' how much a call resets.
-        If (kub <= ElreNix.DalbedexFuncClass.ClearState.Header) Then
+        If (kub <= ElreNix.DalbedexFuncClass.ClearState.Param) Then
             Call DispKoza()
         End If
-        If (kub <= ElreNix.DalbedexFuncClass.ClearState.Grid) Then
+        If (kub <= ElreNix.DalbedexFuncClass.ClearState.Data) Then
             If (aryItiran Is Nothing) Then
                 aryItiran = New List(Of frmKoza.MeisaiClass)
             Else

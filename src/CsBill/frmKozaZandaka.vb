@@ -293,7 +293,7 @@ Public Class frmKozaZandaka
     ''' <param name="kub">初期化区分</param>
     Private Sub InitData(ByVal kub As ClearState)
         ' ClearState levels cascade: a lower value also clears everything a higher one clears.
-        If kub <= ClearState.KeySyu Then  '共通検索条件
+        If kub <= ClearState.Param Then  '共通検索条件
             If pKoza <> 0 Then
                 ' Assigning the unchanged value only re-syncs the filter combo; since the value
                 ' does not change, ParamKoza does not call InitData again.
@@ -322,7 +322,7 @@ Public Class frmKozaZandaka
             '取得フラグ（一覧取得完了）をオフ
             getFlag = False
         End If
-        If kub <= ClearState.Sc01 Then  '画面項目（スキャン区分１【共通】）
+        If kub <= ClearState.Input Then  '画面項目（スキャン区分１【共通】）
             If inpItiran Is Nothing Then
                 inpItiran = New ItiranClass
             Else

@@ -1,6 +1,6 @@
 Imports ElreNix.DalbedexFuncClass
-Imports CsBillFuncClass
-Imports CsBillCommonClass
+Imports CsBill.CsBillFuncClass
+Imports CsBill.CsBillCommonClass
 
 Imports System.Data.SqlClient
 Imports System.IO

@@ -4,7 +4,7 @@ Imports System.Linq
 Imports System.Data
 Imports System.Data.SqlClient
 Imports ElreNix.DalbedexFuncClass
-Imports CsBillCommonClass
+Imports CsBill.CsBillCommonClass
 
 Namespace CsBill
 Partial Public Class frmSikin
@@ -159,9 +159,9 @@ Partial Public Class frmSikin
                                 If obj.Kubun = ENUM_SYORI.Uriage OrElse obj.Kubun = ENUM_SYORI.Siire Then
                                     strStmt = "T04"
 
-                                    ' Purchases look for category 1 entries and sales for category
-                                    ' 2, matched by slip number.
-                                    Dim kb As Short = CShort(IIf(obj.Kubun = ENUM_SYORI.Siire, 1S, 2S))
+                                    ' Purchases look for withdrawal (2) entries and sales for deposit
+                                    ' (1) entries, matched by slip number.
+                                    Dim kb As Short = CShort(IIf(obj.Kubun = ENUM_SYORI.Siire, 2S, 1S))
                                     Dim dno As Integer = obj.DispNo
 
                                     With cmdcount

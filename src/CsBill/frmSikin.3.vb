@@ -44,17 +44,17 @@ Partial Public Class frmSikin
                     ' Returning to None drops the checked items that the finished job worked on.
                     If Me.aryCheck IsNot Nothing Then Me.aryCheck.Clear()
                 Else
-                    ' The >= tests depend on the enum order, OutputData above PrintData above
-                    ' CreateBill; reordering the enum changes which message is shown.
-                    If Me.bmode >= ENUM_BACKGROUND.OutputData Then
+                    ' The >= tests depend on the enum order, PutYayoi above PrintUriage above
+                    ' CreateUriage; reordering the enum changes which message is shown.
+                    If Me.bmode >= ENUM_BACKGROUND.PutYayoi Then
                         Me.LabelMsg.Text = "ただいま出力中です"
-                    ElseIf Me.bmode >= ENUM_BACKGROUND.PrintData Then
-                        ' Entering PrintData requires aryNo to hold at least one slip number,
+                    ElseIf Me.bmode >= ENUM_BACKGROUND.PrintUriage Then
+                        ' Entering a print mode requires aryNo to hold at least one slip number,
                         ' since element 0 is read for the message.
                         Dim lDenNo As Integer = aryNo(0)
                         Me.LabelMsg.Text = String.Format("ただいま印刷中です［{0}］", DenNoToStr(lDenNo))
-                    ElseIf Me.bmode >= ENUM_BACKGROUND.CreateBill Then
-                        ' Entering CreateBill requires actCheckNo to be a valid index into
+                    ElseIf Me.bmode >= ENUM_BACKGROUND.CreateUriage Then
+                        ' Entering a create mode requires actCheckNo to be a valid index into
                         ' aryCheck.
                         Dim iKoza As Integer = Me.aryCheck(Me.actCheckNo).Koza.No
                         Dim iMeisai As Short = Me.aryCheck(Me.actCheckNo).Koza.MeisaiNo
@@ -77,7 +77,7 @@ Partial Public Class frmSikin
         End Set
     End Property
 
-    Default Private Property ParamDay(kub As ENUM_HANI) As Date
+    Default Friend Property ParamDay(kub As ENUM_HANI) As Date
         Get
             Return Me.pDay(kub)
         End Get
@@ -361,7 +361,7 @@ Partial Public Class frmSikin
             ' Setting SyoriMode redraws the mode and the input fields through its setter.
             Me.SyoriMode = ENUM_SYORI.Uriage
         End If
-        If kub <= ClearState.Form Then
+        If kub <= ClearState.Input Then
             ' An existing input object is reset for the current mode rather than replaced.
             If Me.inpItiran Is Nothing Then
                 Me.inpItiran = New ItiranClass

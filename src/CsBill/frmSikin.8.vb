@@ -50,14 +50,14 @@ Namespace CsBill
                 ' In Siire mode the payment closing (Siharai) applies; in every other mode the
                 ' billing closing (Seikyu) applies.
                 Dim syubetu As ENUM_SEIKYUKUBUN = CType(IIf((SyoriMode = ENUM_SYORI.Siire), ENUM_SEIKYUKUBUN.Siharai, ENUM_SEIKYUKUBUN.Seikyu), ENUM_SEIKYUKUBUN)
-                Dim SyubetuAlias As String = GetAlias(CsBillFuncClass.typeSeikyu, syubetu)
+                Dim SyubetuAlias As String = GetAlias(typeSeikyu, syubetu)
 
                 Dim NoukaCode As Integer = 0
                 Dim ShimeDate As Date = Nothing
 
-                ' The stored record before editing is checked in every mode except Syodaku; the
+                ' The stored record before editing is checked in every mode except SinkiTouroku; the
                 ' edited values are checked further down in every mode except deletion.
-                If smode <> SPSyori.Syodaku Then
+                If smode <> SPSyori.SinkiTouroku Then
                     Dim Actve As ItiranClass = ActiveData
                     If (Actve.Uriage.Hiduke.Equals(Nothing) = False) Then
                         NoukaCode = Actve.Nouka.Code
@@ -85,7 +85,7 @@ Namespace CsBill
                 If smode <> SPSyori.Sakujyo Then
                     If inpItiran.Uriage.Hiduke.Equals(Nothing) = False Then
                         ' NoukaCode is 0 when the original record had no date or the mode is
-                        ' Syodaku, and the customer code was already required to be positive, so a
+                        ' SinkiTouroku, and the customer code was already required to be positive, so a
                         ' fresh closing lookup always happens then. With the same customer, the
                         ' closing date found above is reused without a second query.
                         If inpItiran.Nouka.Code <> NoukaCode Then
@@ -112,7 +112,7 @@ Namespace CsBill
             ' withdrawal in Siire mode, a deposit otherwise. A hit only adds an overridable
             ' warning.
             If rtn = RetCode.Success Then
-                If smode <> SPSyori.Syodaku Then
+                If smode <> SPSyori.SinkiTouroku Then
                     '売上データ側
                     '出金データチェック
                     Dim actv As ItiranClass = ActiveData
@@ -155,7 +155,7 @@ Namespace CsBill
                     FocusInput.Focus()
                 End If
 
-            ElseIf smode = SPSyori.Syodaku Then
+            ElseIf smode = SPSyori.SinkiTouroku Then
                 '確認クリア
                 With inpItiran
                     .Uriage.No = 0
@@ -266,7 +266,7 @@ Namespace CsBill
                     CType(Tbox, TextBox).Text = No.ToString("#")
                     ' An unchanged code leaves the loaded customer data alone.
                     If No = inpItiran.Nouka.Code Then Exit Sub
-                    Call set_DataNouka(Index, No)
+                    DataNouka(Index) = No
 
                 Case 3  '商品区分
                     Dim Code As Short = CShort(StrToL(CType(Tbox, TextBox).Text))
@@ -275,13 +275,13 @@ Namespace CsBill
                     inpItiran.Syohin.Kubun = CType(Code, EnumSyohin)
                     ' Changing the category reloads the product through the product-code index
                     ' with code 0.
-                    Call set_DataSyohin(4, 0)
+                    DataSyohin(4) = 0
 
                 Case 4  '商品コード
                     Dim No As Integer = CInt(StrToL(CType(Tbox, TextBox).Text))
                     CType(Tbox, TextBox).Text = No.ToString("#")
                     If No = inpItiran.Syohin.Code Then Exit Sub
-                    Call set_DataSyohin(Index, No)
+                    DataSyohin(Index) = No
 
                 Case 5  '商品名
                     Dim Name As String = MojiCut(CType(Tbox, TextBox).Text, Tbox.MaxLength, False)
@@ -490,7 +490,7 @@ Namespace CsBill
 #End Region
 
         ''' <summary>
-        ''' Same rules as CheckInput_Uriage but without the bank-account payment check. Syodaku
+        ''' Same rules as CheckInput_Uriage but without the bank-account payment check. SinkiTouroku
         ''' clears only the record number and confirmation state here.
         ''' </summary>
         Private Function CheckInput_Nyukin(ByVal smode As SPSyori) As RetCode
@@ -516,12 +516,12 @@ Namespace CsBill
                 ' Only Syukin mode checks the payment closing; every other mode checks the billing
                 ' closing.
                 Dim syubetu As ENUM_SEIKYUKUBUN = CType(IIf((SyoriMode = ENUM_SYORI.Syukin), ENUM_SEIKYUKUBUN.Siharai, ENUM_SEIKYUKUBUN.Seikyu), ENUM_SEIKYUKUBUN)
-                Dim SyubetuAlias As String = GetAlias(CsBillFuncClass.typeSeikyu, syubetu)
+                Dim SyubetuAlias As String = GetAlias(typeSeikyu, syubetu)
 
                 Dim NoukaCode As Integer = 0
                 Dim ShimeDate As Date = Nothing
 
-                If smode <> SPSyori.Syodaku Then
+                If smode <> SPSyori.SinkiTouroku Then
                     Dim Actve As ItiranClass = ActiveData
                     If (Actve.Nyukin.Hiduke.Equals(Nothing) = False) Then
                         NoukaCode = Actve.Nouka.Code
@@ -592,7 +592,7 @@ Namespace CsBill
                     FocusInput.Focus()
                 End If
 
-            ElseIf smode = SPSyori.Syodaku Then
+            ElseIf smode = SPSyori.SinkiTouroku Then
                 '確認クリア
                 With inpItiran
                     .Nyukin.No = 0
@@ -654,7 +654,7 @@ Namespace CsBill
                     Dim No As Integer = CInt(StrToL(CType(Tbox, TextBox).Text))
                     CType(Tbox, TextBox).Text = No.ToString("#")
                     If No = inpItiran.Nouka.Code Then Exit Sub
-                    Call set_DataNouka(Index, No)
+                    DataNouka(Index) = No
 
                 Case 11
                     ' The amount is always written back, even when unchanged, and is kept as a

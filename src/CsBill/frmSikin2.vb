@@ -257,7 +257,19 @@ Partial Public Class frmSikin
         <ElreNix.Alias("弥生CSV出力")> PutYayoi
     End Enum
 
-    Private Enum ENUM_HANI As Integer
+    ''' <summary>
+    ''' Targets of DataNouka and DataSyohin: each value is the number of the LTextBox it reads.
+    ''' </summary>
+    Private Enum ENUM_GETDATA As Integer
+        GetBaseData = 1
+        InputUriage = 2
+        SyohinUriage = 4
+        InputNyukin = 10
+        InputKouza = 13
+        SyohinKouza = 15
+    End Enum
+
+    Friend Enum ENUM_HANI As Integer
         Kaisi
         Syuryo
     End Enum

@@ -184,9 +184,9 @@ Public Class frmSikiri
     ''' <param name="kub">初期化区分</param>
     ''' <remarks></remarks>
     Private Sub InitData(ByVal kub As ClearState)
-        ' ClearState.Value also resets the parameters, and the Data step below then runs as well.
+        ' ClearState.Param also resets the parameters, and the Data step below then runs as well.
         ' During the first load the setters skip their own clearing because first is still set.
-        If kub <= ClearState.Value Then
+        If kub <= ClearState.Param Then
             ParamDay = SysDate()
             ParamSime = 0
             ParamNouka = 0
@@ -1052,9 +1052,9 @@ Public Class frmSikiri
                                                 Dim item As New MeisaiClass
                                                 With item
                                                     If dkub = ENUM_SYORI.Siharai Then
-                                                        .Kubun = EnumTokushu.Tokushu_Meisai
+                                                        .Kubun = EnumSiharaiInji.Title
                                                     Else
-                                                        .Kubun = EnumTokushu.Tokushu_Meisai
+                                                        .Kubun = EnumSeikyuInji.Title
                                                     End If
                                                     .SyohinName = String.Format("----- 以下、{0} -----", hdgTitle)
                                                 End With
@@ -1064,9 +1064,9 @@ Public Class frmSikiri
                                             cnt = 0
                                             With ittem
                                                 If dkub = ENUM_SYORI.Siharai Then
-                                                    .Kubun = EnumNT.NT_Nyusyukkin
+                                                    .Kubun = EnumSiharaiInji.Syukin
                                                 Else
-                                                    .Kubun = EnumNT.NT_Nyusyukkin
+                                                    .Kubun = EnumSeikyuInji.Nyukin
                                                 End If
                                                 .DenNo = dr.GetInt32(cnt) : cnt += 1
                                                 .DenpyoDay = dr.GetDateTime(cnt) : cnt += 1
@@ -1173,7 +1173,7 @@ Public Class frmSikiri
                                         "  and ([入出金区分]={2}) " +
                                         "order by [取扱日], [Ｎｏ], [明細Ｎｏ];", SQLSetString, _
                                           IIf(dkub = ENUM_SYORI.Siharai, "支払", "預り"), _
-                                          IIf(dkub = ENUM_SYORI.Siharai, CShort(EnumSyukin.NM_Siharai), CShort(EnumNyukin.NM_Azukari)))
+                                          IIf(dkub = ENUM_SYORI.Siharai, CShort(EnumNyuSyukin.Syukin), CShort(EnumNyuSyukin.Nyukin)))
                             With .Parameters
                                 .Add("@ncd", SqlDbType.Int).Value = clsS.NoukaCode
                                 .Add("@dayS", SqlDbType.[Date]).Value = clsHeader(dkub).DayStart.Date
@@ -1188,9 +1188,9 @@ Public Class frmSikiri
                                                 Dim item As New MeisaiClass
                                                 With item
                                                     If dkub = ENUM_SYORI.Siharai Then
-                                                        .Kubun = EnumTokushu.Tokushu_Meisai
+                                                        .Kubun = EnumSiharaiInji.Title
                                                     Else
-                                                        .Kubun = EnumTokushu.Tokushu_Meisai
+                                                        .Kubun = EnumSeikyuInji.Title
                                                     End If
                                                     .SyohinName = String.Format("----- 以下、口座{0} -----", hdgTitle)
                                                 End With
@@ -1200,9 +1200,9 @@ Public Class frmSikiri
                                             cnt = 0
                                             With itm
                                                 If dkub = ENUM_SYORI.Siharai Then
-                                                    .Kubun = EnumNT.NT_Koza
+                                                    .Kubun = EnumSiharaiInji.Koza
                                                 Else
-                                                    .Kubun = EnumNT.NT_Koza
+                                                    .Kubun = EnumSeikyuInji.Koza
                                                 End If
                                                 .DenNo = dr.GetInt32(cnt) : cnt += 1
                                                 .DenpyoDay = dr.GetDateTime(cnt) : cnt += 1
@@ -1322,9 +1322,9 @@ Public Class frmSikiri
                                                 Dim item As New MeisaiClass
                                                 With item
                                                     If eSyori = ENUM_SYORI.Siharai Then
-                                                        .Kubun = EnumTokushu.Tokushu_Meisai
+                                                        .Kubun = EnumSiharaiInji.Title
                                                     Else
-                                                        .Kubun = EnumTokushu.Tokushu_Meisai
+                                                        .Kubun = EnumSeikyuInji.Title
                                                     End If
                                                     .SyohinName = String.Format("----- 以下、{0} -----", hdgTitle)
                                                 End With
@@ -1335,9 +1335,9 @@ Public Class frmSikiri
                                             cnt = 0
                                             With itm
                                                 If eSyori = ENUM_SYORI.Siharai Then
-                                                    .Kubun = EnumNT.NT_Torihiki
+                                                    .Kubun = EnumSiharaiInji.Siire
                                                 Else
-                                                    .Kubun = EnumNT.NT_Torihiki
+                                                    .Kubun = EnumSeikyuInji.Uriage
                                                 End If
                                                 .DenNo = dr.GetInt32(cnt) : cnt += 1
                                                 .DenpyoDay = dr.GetDateTime(cnt) : cnt += 1
@@ -1367,13 +1367,13 @@ Public Class frmSikiri
                                                 ' written as a detail row, but its Kingaku adds to
                                                 ' no total and so not to Torihiki.
                                                 Select Case itm.ZeiKubun.Value
-                                                    Case EnumZeiKubun.ZK_Kazeiuriage, EnumZeiKubun.ZK_Kazeishire
+                                                    Case EnumSyohiZei.UtiZei, EnumSyohiZei.SotoZei
                                                         lTh += New Decimal(itm.Kingaku)
                                                         lJh += tav
-                                                    Case EnumZeiKubun.ZK_Hikazei
+                                                    Case EnumSyohiZei.HiKazei
                                                         lTl += New Decimal(itm.Kingaku)
 
-                                                    Case EnumZeiKubun.ZK_Keigenuriage, EnumZeiKubun.ZK_Keigenshire
+                                                    Case EnumSyohiZei.UtiZei_Keigen, EnumSyohiZei.SotoZei_Keigen
                                                         lT0 += New Decimal(itm.Kingaku)
                                                         lJl += tav
                                                 End Select

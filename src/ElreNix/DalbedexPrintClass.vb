@@ -295,7 +295,7 @@ Namespace ElreNix
         ''' Draws on row and column boundaries, with no vertical centring. pW picks the pen, and an
         ''' unknown value draws like Normal.
         ''' </summary>
-        Friend Sub PrnLineT(ByVal g As Graphics, ByVal xPs As Single, ByVal yPs As Single, ByVal xPe As Single, ByVal yPe As Single, ByVal pW As PRNLINE, ByVal pL As PRNRECT)
+        Friend Sub PrnLineT(ByVal g As Graphics, ByVal xPs As Single, ByVal yPs As Single, ByVal xPe As Single, ByVal yPe As Single, Optional ByVal pW As PRNLINE = PRNLINE.Normal, Optional ByVal pL As PRNRECT = PRNRECT.Line)
             Dim f_pen As Pen = New Pen(Color.Black)
             Select Case pW
                 Case PRNLINE.Normal

@@ -101,7 +101,7 @@ Public Class LTextBox
         End Get
         Set(ByVal value As DalbedexFuncClass.LTextInputType)
             Select Case value
-                Case 0, DalbedexFuncClass.LTextInputType.Another, DalbedexFuncClass.LTextInputType.NumAlfa, DalbedexFuncClass.LTextInputType.Alfa, DalbedexFuncClass.LTextInputType.Zenkaku, DalbedexFuncClass.LTextInputType.Number, DalbedexFuncClass.LTextInputType.Hiduke, DalbedexFuncClass.LTextInputType.Jikoku
+                Case 0, DalbedexFuncClass.LTextInputType.Another, DalbedexFuncClass.LTextInputType.NumAlfa, DalbedexFuncClass.LTextInputType.Hankaku, DalbedexFuncClass.LTextInputType.Zenkaku, DalbedexFuncClass.LTextInputType.Number, DalbedexFuncClass.LTextInputType.Hiduke, DalbedexFuncClass.LTextInputType.Jikoku
                     ' Changing to a different type resets min, max and pattern to their defaults.
                     ' Setting the same type again keeps them. In code, set InputDataType before
                     ' InputMin, InputMax and InputReg.
@@ -401,7 +401,7 @@ Public Class LTextBox
                         ' cases, so over-long valid text is cut to MaxLength here.
                         Text = checkval.Substring(0, MaxLength)
                     End If
-                Case DalbedexFuncClass.LTextInputType.Alfa
+                Case DalbedexFuncClass.LTextInputType.Hankaku
                     ' The pattern allows only half-width characters: space through tilde, plus
                     ' half-width katakana.
                     If Not Regex.IsMatch(checkval, "^[ -~｡-ﾟ]*$") Then

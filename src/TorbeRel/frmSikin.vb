@@ -1,23 +1,10 @@
 Imports ElreNix.DalbedexFuncClass
 
-Namespace TorbeRel
+Namespace CsBill
 Partial Public Class frmSikin
     Inherits frmBase
 
     Partial Public Class ItiranClass
-        ''' <summary>
-        ''' One row of the list. Kubun decides which of the member objects the Disp properties read,
-        ''' so the object for that kind must be set; the others are never touched for that row.
-        ''' </summary>
-        Public Kubun As ENUM_SYORI
-        Public Nouka As NoukaClass
-        Public Syohin As SyohinClass
-        Public Uriage As UriageClass
-        Public Nyukin As NyukinClass
-        Public Sikiri As SikiriClass
-        Public Koza As KozaClass
-        Public Tekiyo As String
-        Public Kakunin As TorbeRelFuncClass.EnumKakunin
         ''' <summary>
         ''' The enum type is kept once so that KubunName does not call GetType on every read.
         ''' </summary>
@@ -36,7 +23,7 @@ Partial Public Class frmSikin
 
         Public ReadOnly Property KubunName() As String
             Get
-                Return TorbeRelFuncClass.GetAlias(tKubun, Kubun)
+                Return CsBillFuncClass.GetAlias(tKubun, Kubun)
             End Get
         End Property
 
@@ -132,9 +119,9 @@ Partial Public Class frmSikin
                         ' purchases with no farmer set, always round down.
                         If Kubun <> ENUM_SYORI.Uriage AndAlso Nouka IsNot Nothing Then
                             Select Case Nouka.Hasuu
-                                Case TorbeRelCommonClass.EnumHasuu.SisyaGonyu
+                                Case CsBillCommonClass.EnumHasuu.SisyaGonyu
                                     fx = LNumericFix.Round
-                                Case TorbeRelCommonClass.EnumHasuu.Kiriage
+                                Case CsBillCommonClass.EnumHasuu.Kiriage
                                     fx = LNumericFix.RoundUp
                                 ' Any rounding setting other than the two named ones also rounds
                                 ' down.
@@ -167,7 +154,7 @@ Partial Public Class frmSikin
         '-----確認-----
         Public ReadOnly Property DispKakunin() As Boolean
             Get
-                Return Kakunin = TorbeRelFuncClass.EnumKakunin.Zumi
+                Return Kakunin = CsBillFuncClass.EnumKakunin.Zumi
             End Get
         End Property
 
@@ -216,23 +203,13 @@ Partial Public Class frmSikin
 
     End Class
 
-#Region "メンバー変数"
-
-    ''' <summary>
-    ''' The checked rows that DeleteData and DeleteStock act on. Both methods walk it in the same
-    ''' order.
-    ''' </summary>
-    Private aryCheck As List(Of ItiranClass)
-
-#End Region
-
 #Region "削除処理"
 
     ''' <summary>
     ''' Deletes every row in aryCheck inside one transaction. The result is always returned as a
-    ''' TorbeRelException, even on success. Its code says whether the batch was committed.
+    ''' CsBillException, even on success. Its code says whether the batch was committed.
     ''' </summary>
-    Private Function DeleteData() As TorbeRelException
+    Private Function DeleteData() As CsBillException
         Dim rtnCode As RetCode = RetCode.Success
         Dim tableName As String = ""
         Dim retKey As String = ""
@@ -250,7 +227,7 @@ Partial Public Class frmSikin
         Dim resValue As Integer = 0
 
         Try
-            Using cn As New SqlClient.SqlConnection(TorbeRelCommonClass.MyXMLData.DBConnectionS)
+            Using cn As New SqlClient.SqlConnection(CsBillCommonClass.MyXMLData.DBConnectionS)
                 cn.Open()
                 Try
                     ' If the Using block is left by an exception before Commit, disposing the
@@ -534,7 +511,7 @@ Partial Public Class frmSikin
         If Not String.IsNullOrEmpty(retKey) Then
             retKey = String.Format("{0}: {1}No=[{2}]: 削除処理", retKey, WkBiko, SubNo)
         End If
-        Return New TorbeRelException(rtnCode, tableName, retKey, retEx)
+        Return New CsBillException(rtnCode, tableName, retKey, retEx)
     End Function
 
     ''' <summary>
