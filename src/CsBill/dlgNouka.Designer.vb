@@ -120,8 +120,6 @@ Partial Class dlgNouka
         '
         'BS
         '
-        Me.BS.DataMember = "農家顧客"
-        Me.BS.DataSource = Me.DS
         '
         'DS
         '
@@ -195,6 +193,9 @@ Partial Class dlgNouka
         CType(Me.BS, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.DS, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.農家顧客, System.ComponentModel.ISupportInitialize).EndInit()
+        ' Bound once the tables exist: Mono's BindingSource forgets a DataMember set before DataSource.
+        Me.BS.DataSource = Me.DS
+        Me.BS.DataMember = "農家顧客"
         Me.ResumeLayout(False)
         Me.PerformLayout()
 

@@ -120,8 +120,6 @@ Partial Class dlgSyain
         '
         'BS
         '
-        Me.BS.DataMember = "社員"
-        Me.BS.DataSource = Me.DS
         '
         'DS
         '
@@ -195,6 +193,9 @@ Partial Class dlgSyain
         CType(Me.BS, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.DS, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.社員, System.ComponentModel.ISupportInitialize).EndInit()
+        ' Bound once the tables exist: Mono's BindingSource forgets a DataMember set before DataSource.
+        Me.BS.DataSource = Me.DS
+        Me.BS.DataMember = "社員"
         Me.ResumeLayout(False)
         Me.PerformLayout()
 

@@ -120,8 +120,6 @@ Partial Class dlgSyohin
         '
         'BS
         '
-        Me.BS.DataMember = "商品"
-        Me.BS.DataSource = Me.DS
         '
         'DS
         '
@@ -181,6 +179,9 @@ Partial Class dlgSyohin
         CType(Me.BS, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.DS, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.商品, System.ComponentModel.ISupportInitialize).EndInit()
+        ' Bound once the tables exist: Mono's BindingSource forgets a DataMember set before DataSource.
+        Me.BS.DataSource = Me.DS
+        Me.BS.DataMember = "商品"
         Me.ResumeLayout(False)
         Me.PerformLayout()
 

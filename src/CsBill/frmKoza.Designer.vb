@@ -218,8 +218,6 @@ Partial Class frmKoza
         '
         'BS
         '
-        Me.BS.DataMember = "口座"
-        Me.BS.DataSource = Me.DS
         '
         'DS
         '
@@ -294,6 +292,9 @@ Partial Class frmKoza
         CType(Me.BS, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.DS, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.口座, System.ComponentModel.ISupportInitialize).EndInit()
+        ' Bound once the tables exist: Mono's BindingSource forgets a DataMember set before DataSource.
+        Me.BS.DataSource = Me.DS
+        Me.BS.DataMember = "口座"
         Me.ResumeLayout(False)
 
     End Sub

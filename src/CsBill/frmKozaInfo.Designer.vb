@@ -248,8 +248,6 @@ Partial Class frmKozaInfo
         '
         'BS
         '
-        Me.BS.DataMember = "口座明細"
-        Me.BS.DataSource = Me.DS
         '
         'LDGV
         '
@@ -529,6 +527,9 @@ Partial Class frmKozaInfo
         CType(Me.口座明細, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.BS, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.LDGV, System.ComponentModel.ISupportInitialize).EndInit()
+        ' Bound once the tables exist: Mono's BindingSource forgets a DataMember set before DataSource.
+        Me.BS.DataSource = Me.DS
+        Me.BS.DataMember = "口座明細"
         Me.ResumeLayout(False)
 
     End Sub

@@ -328,8 +328,6 @@ Partial Class frmKozaMeisai
         '
         'BS
         '
-        Me.BS.DataMember = "口座明細"
-        Me.BS.DataSource = Me.DS
         '
         'DS
         '
@@ -1112,6 +1110,9 @@ Partial Class frmKozaMeisai
         CType(Me.口座明細, System.ComponentModel.ISupportInitialize).EndInit()
         Me.PanelMeisai.ResumeLayout(False)
         Me.PanelMeisai.PerformLayout()
+        ' Bound once the tables exist: Mono's BindingSource forgets a DataMember set before DataSource.
+        Me.BS.DataSource = Me.DS
+        Me.BS.DataMember = "口座明細"
         Me.ResumeLayout(False)
 
     End Sub

@@ -251,8 +251,6 @@ Partial Class frmKozaZandaka
         '
         'BS
         '
-        Me.BS.DataMember = "口座残高"
-        Me.BS.DataSource = Me.DS
         '
         'DS
         '
@@ -490,6 +488,9 @@ Partial Class frmKozaZandaka
         CType(Me.口座残高, System.ComponentModel.ISupportInitialize).EndInit()
         Me.PanelZandaka.ResumeLayout(False)
         Me.PanelZandaka.PerformLayout()
+        ' Bound once the tables exist: Mono's BindingSource forgets a DataMember set before DataSource.
+        Me.BS.DataSource = Me.DS
+        Me.BS.DataMember = "口座残高"
         Me.ResumeLayout(False)
 
     End Sub

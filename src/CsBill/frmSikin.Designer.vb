@@ -728,9 +728,6 @@ Partial Class frmSikin
         '
         'BS
         '
-        Me.BS.DataMember = "Itiran"
-        Me.BS.DataSource = Me.DS
-        Me.BS.Sort = "日付,農家顧客コード,区分コード"
         '
         'DS
         '
@@ -3336,6 +3333,10 @@ Partial Class frmSikin
         Me.PanelSeikyu.ResumeLayout(False)
         Me.PanelKoza.ResumeLayout(False)
         Me.PanelKoza.PerformLayout()
+        ' Bound once the tables exist: Mono's BindingSource forgets a DataMember set before DataSource.
+        Me.BS.DataSource = Me.DS
+        Me.BS.DataMember = "Itiran"
+        Me.BS.Sort = "日付,農家顧客コード,区分コード"
         Me.ResumeLayout(False)
         Me.PerformLayout()
 

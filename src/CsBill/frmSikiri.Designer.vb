@@ -319,8 +319,6 @@ Partial Class frmSikiri
         '
         'BS
         '
-        Me.BS.DataMember = "結果"
-        Me.BS.DataSource = Me.DS
         Me.BS.Filter = "結果<>1"
         '
         'DS
@@ -413,6 +411,9 @@ Partial Class frmSikiri
         CType(Me.BS, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.DS, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.結果, System.ComponentModel.ISupportInitialize).EndInit()
+        ' Bound once the tables exist: Mono's BindingSource forgets a DataMember set before DataSource.
+        Me.BS.DataSource = Me.DS
+        Me.BS.DataMember = "結果"
         Me.ResumeLayout(False)
         Me.PerformLayout()
 

@@ -528,8 +528,6 @@ Partial Class frmSikiriMeisai
         '
         'BS
         '
-        Me.BS.DataMember = "仕切明細"
-        Me.BS.DataSource = Me.DS
         '
         'DS
         '
@@ -1125,6 +1123,9 @@ Partial Class frmSikiriMeisai
         CType(Me.BS, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.DS, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.仕切明細, System.ComponentModel.ISupportInitialize).EndInit()
+        ' Bound once the tables exist: Mono's BindingSource forgets a DataMember set before DataSource.
+        Me.BS.DataSource = Me.DS
+        Me.BS.DataMember = "仕切明細"
         Me.ResumeLayout(False)
 
     End Sub

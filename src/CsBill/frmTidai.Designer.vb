@@ -175,8 +175,6 @@ Partial Class frmTidai
         '
         'BS
         '
-        Me.BS.DataMember = "Itiran"
-        Me.BS.DataSource = Me.DS
         Me.BS.Filter = ""
         '
         'DS
@@ -594,6 +592,9 @@ Partial Class frmTidai
         CType(Me.DS, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.Itiran, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.LDGV, System.ComponentModel.ISupportInitialize).EndInit()
+        ' Bound once the tables exist: Mono's BindingSource forgets a DataMember set before DataSource.
+        Me.BS.DataSource = Me.DS
+        Me.BS.DataMember = "Itiran"
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
