@@ -61,6 +61,10 @@ Public NotInheritable Class Priv
         p.SetValue(target, If(value IsNot Nothing AndAlso p.PropertyType.IsEnum, [Enum].ToObject(p.PropertyType, value), value), index)
     End Sub
 
+    Public Shared Sub SetField(target As Object, name As String, value As Object)
+        target.GetType().GetField(name, Any).SetValue(target, value)
+    End Sub
+
     Public Shared Function [Get](target As Object, name As String) As Object
         Dim f = target.GetType().GetField(name, Any)
         If f IsNot Nothing Then Return f.GetValue(target)
@@ -71,4 +75,27 @@ Public NotInheritable Class Priv
     Public Shared Function Enum_(owner As Type, enumName As String, member As String) As Object
         Return [Enum].Parse(owner.GetNestedType(enumName, Any), member)
     End Function
+End Class
+
+''' <summary>What a person does on a screen: types into a box and leaves it.</summary>
+Public NotInheritable Class Keys_
+    Public Shared Sub Type(c As Control, text As String)
+        c.Focus()
+        c.Text = text
+        Priv.Call(c, "OnValidating", New ComponentModel.CancelEventArgs())
+    End Sub
+
+    Public Shared Sub Pick(c As ComboBox, value As Object)
+        c.Focus()
+        c.SelectedValue = value
+        Priv.Call(c, "OnValidating", New ComponentModel.CancelEventArgs())
+    End Sub
+
+    ''' <summary>Presses a function key's button and waits for the screen's background work.</summary>
+    Public Shared Sub Press(f As frmBase, b As Button, Optional ms As Integer = 15000)
+        b.PerformClick()
+        Assert.True(Ui.WaitFor(Function() Not CBool(Priv.Get(f, "Progress")), ms), b.Text & ": " & String.Join(" | ", Ui.Messages))
+        Ui.Pump(100)
+        Assert.True(Ui.WaitFor(Function() Not CBool(Priv.Get(f, "Progress")), ms), b.Text & ": " & String.Join(" | ", Ui.Messages))
+    End Sub
 End Class

@@ -71,6 +71,11 @@ Public NotInheritable Class Ui
                 Dim text = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                 Messages.Add(If(text Is Nothing, f.Text, CStr(text.GetValue(f))))
                 f.DialogResult = Answer
+            ElseIf f.GetType().Assembly Is GetType(Form).Assembly AndAlso f.Modal Then
+                ' a file, folder or print dialog: taken as it stands
+                Messages.Add("dialog:" & f.Text)
+                Dim accept = TryCast(f.AcceptButton, Button)
+                If accept IsNot Nothing Then accept.PerformClick() Else f.DialogResult = DialogResult.OK
             End If
         Next
     End Sub

@@ -11,6 +11,7 @@ pg_lsclusters -h | while read -r ver cluster _ status _; do
 done
 psql_pg() { runuser -u postgres -- psql -v ON_ERROR_STOP=1 -qtA "$@"; }
 if [ "${1:-}" = --reset ]; then
+    pkill -f SqlServerStandIn.dll || true
     psql_pg -c "drop database if exists csbill with (force)"
 fi
 if [ "$(psql_pg -c "select count(*) from pg_database where datname = 'csbill'")" = 0 ]; then
