@@ -8,6 +8,7 @@ Imports System.Reflection
 ''' </summary>
 Public NotInheritable Class StandIn
     Public Const Funds As String = "Data Source=127.0.0.1,14330;Initial Catalog=資金DB;User ID=csbill;Password=csbill"
+    Public Const Field As String = "Data Source=127.0.0.1,14330;Initial Catalog=圃場DB;User ID=csbill;Password=csbill"
 
     Public Shared ReadOnly Property Top As String
         Get
@@ -19,10 +20,10 @@ Public NotInheritable Class StandIn
         End Get
     End Property
 
-    ''' <summary>Starts the program's settings from stubs/CsBill.exe.xml.</summary>
+    ''' <summary>Starts the program's settings from stubs/CsBill.exe.xml, its PMSFolder made absolute.</summary>
     Public Shared Function UseSettings() As String
         Dim dir = Settings.NewFolder()
-        File.Copy(Path.Combine(Top, "stubs", "CsBill.exe.xml"), Path.Combine(dir, "CsBill.exe.xml"))
+        File.WriteAllText(Path.Combine(dir, "CsBill.exe.xml"), File.ReadAllText(Path.Combine(Top, "stubs", "CsBill.exe.xml")).Replace(">stubs/PMSFolder<", ">" & Path.Combine(Top, "stubs", "PMSFolder") & "<"))
         My.MyApplication.LoadSettings(dir)
         Return dir
     End Function
@@ -38,7 +39,11 @@ Public NotInheritable Class StandIn
     End Sub
 
     Public Shared Function Scalar(sql As String, ParamArray values As Object()) As Object
-        Using cn As New SqlConnection(Funds), cmd As New SqlCommand(sql, cn)
+        Return ScalarOn(Funds, sql, values)
+    End Function
+
+    Public Shared Function ScalarOn(catalog As String, sql As String, ParamArray values As Object()) As Object
+        Using cn As New SqlConnection(catalog), cmd As New SqlCommand(sql, cn)
             For k = 0 To values.Length - 1
                 cmd.Parameters.AddWithValue("@p" & k, values(k))
             Next

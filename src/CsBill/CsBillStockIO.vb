@@ -131,16 +131,15 @@ Namespace CsBill
                                             pConnectionString.SetValue(tClass, CsBillCommonClass.MyXMLData.DBConnectionH, Nothing)
                                             pSqlTrans.SetValue(tClass, tran, Nothing)
 
-                                            ' On delete, Den is cleared and DenNo is never set.
-                                            ' This pairs with the False flag passed to Update
-                                            ' below.
+                                            ' On delete, Den is cleared, which pairs with the
+                                            ' False flag passed to Update below. DenNo names the
+                                            ' slip in every mode.
                                             If smode = SPSyori.Sakujyo Then
                                                 '削除の場合は伝票処理区分を空にする
                                                 pDen.SetValue(tClass, "", Nothing)
-                                            Else
-                                                '伝票番号セット
-                                                pDenNo.SetValue(tClass, clsData.DenNo, Nothing)
                                             End If
+                                            '伝票番号セット
+                                            pDenNo.SetValue(tClass, clsData.DenNo, Nothing)
 
                                             '在庫処理実行
                                             mUpdate.Invoke(tClass, New Object() {clsData.ZaikoTable, _

@@ -140,3 +140,34 @@ INSERT INTO T_TO_DY VALUES
     ('BLOCK01', 4, 999, 1, 'Z-01', '所有者不明', '500', '5000', 1000, NULL, NULL);
 INSERT INTO M_JISYA VALUES
     ('BLOCK01', 'みどり営農組合', '060-0000', '北海道札幌市', '中央区北2条', '西2丁目 営農ビル', '3階', '011-222-3333', '011-222-4444');
+
+-- stock slips (written by StockIO.dll): header and lines
+CREATE TABLE T_ZAIKO_DEN (
+    データブロックID varchar(40) NOT NULL,
+    伝票番号    int NOT NULL,
+    処理区分    varchar(2),
+    処理日      date,
+    取引先コード varchar(10),
+    納品先コード varchar(10),
+    社員コード  varchar(10),
+    摘要        varchar(30),
+    PRIMARY KEY (データブロックID, 伝票番号)
+);
+CREATE TABLE T_ZAIKO_MEI (
+    データブロックID varchar(40) NOT NULL,
+    伝票番号    int NOT NULL,
+    行番号      int NOT NULL,
+    場所コード  varchar(10),
+    区分コード  varchar(10),
+    種別コード  varchar(10),
+    資材区分    varchar(30),
+    資材コード  varchar(10),
+    資材名      varchar(30),
+    単位        varchar(10),
+    単価        numeric(14,4),
+    数量        double precision,
+    行摘要      varchar(30),
+    JAN         varchar(20),
+    PRIMARY KEY (データブロックID, 伝票番号, 行番号),
+    FOREIGN KEY (データブロックID, 伝票番号) REFERENCES T_ZAIKO_DEN
+);

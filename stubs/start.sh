@@ -1,10 +1,16 @@
 #!/usr/bin/env bash
-# Starts the SQL Server stand-in: PostgreSQL (creating and loading the database csbill on first
-# use, or again with --reset), then the TDS listener on 127.0.0.1:${CSBILL_SQL_PORT:-14330}.
+# Builds and starts the stand-ins: PMS's StockIO.dll and Config.exe (built into stubs/PMSFolder, the
+# PMSFolder of stubs/CsBill.exe.xml), then the SQL Server stand-in: PostgreSQL (creating and loading
+# the database csbill on first use, or again with --reset) and the TDS listener on
+# 127.0.0.1:${CSBILL_SQL_PORT:-14330}.
 set -euo pipefail
 here=$(cd "$(dirname "$0")" && pwd)
-top=$(cd "$here/../.." && pwd)
+top=$(cd "$here/.." && pwd)
 port=${CSBILL_SQL_PORT:-14330}
+
+for p in StockIO Config; do
+    dotnet build "$here/$p/$p.vbproj" -o "$here/PMSFolder" -v q -nologo >/dev/null
+done
 
 pg_lsclusters -h | while read -r ver cluster _ status _; do
     [ "$status" = online ] || pg_ctlcluster "$ver" "$cluster" start
@@ -25,8 +31,8 @@ if [ "$(psql_pg -c "select count(*) from pg_database where datname = 'csbill'")"
 fi
 
 if ! (exec 3<>"/dev/tcp/127.0.0.1/$port") 2>/dev/null; then
-    dotnet build "$here/SqlServerStandIn.vbproj" -c Release -o "$here/bin/out" -v q -nologo >/dev/null
-    nohup dotnet "$here/bin/out/SqlServerStandIn.dll" --port "$port" >/tmp/csbill-sqlserver.log 2>&1 &
+    dotnet build "$here/sqlserver/SqlServerStandIn.vbproj" -c Release -o "$here/sqlserver/bin/out" -v q -nologo >/dev/null
+    nohup dotnet "$here/sqlserver/bin/out/SqlServerStandIn.dll" --port "$port" >/tmp/csbill-sqlserver.log 2>&1 &
     for _ in $(seq 50); do
         (exec 3<>"/dev/tcp/127.0.0.1/$port") 2>/dev/null && break
         sleep 0.2
