@@ -128,3 +128,64 @@ LANGUAGE sql AS $$
     SELECT * FROM 入出金登録('t11_出金', '出金区分', 'seq_t11', p_処理フラグ, p_入力担当者コード, p_Ｎｏ,
         p_農家顧客コード, p_口座コード, p_日付, p_出金区分, p_金額, p_摘要, p_確認フラグ)
 $$;
+
+-- bank-statement imports: the header (T03_口座); deleting it removes its lines
+CREATE SEQUENCE Seq_T03 MINVALUE 10000001 MAXVALUE 999999999;
+
+CREATE FUNCTION sp_T03_口座登録(p_処理フラグ smallint, p_入力担当者コード smallint, INOUT p_Ｎｏ int, p_口座コード int,
+    p_日付 date, p_明細数 int, p_入金金額 int, p_出金金額 int, p_摘要 varchar, p_年 smallint, OUT "return" int)
+LANGUAGE plpgsql AS $$
+BEGIN
+    IF p_処理フラグ = 0 THEN
+        IF p_日付 IS NULL THEN "return" := -1; RETURN; END IF;
+        p_Ｎｏ := NextＮｏ('seq_t03');
+        IF p_Ｎｏ IS NULL THEN "return" := -2; RETURN; END IF;
+        INSERT INTO T03_口座 (Ｎｏ, 口座コード, 日付, 明細数, 入金金額, 出金金額, 摘要, 年, 入力担当者コード)
+        VALUES (p_Ｎｏ, coalesce(p_口座コード, 0), p_日付, coalesce(p_明細数, 0), coalesce(p_入金金額, 0),
+                coalesce(p_出金金額, 0), coalesce(p_摘要, ''), coalesce(p_年, 0), coalesce(p_入力担当者コード, 0));
+        "return" := 0;
+    ELSIF p_処理フラグ = 2 THEN
+        DELETE FROM T04_口座明細 WHERE Ｎｏ = p_Ｎｏ;
+        DELETE FROM T03_口座 WHERE Ｎｏ = p_Ｎｏ;
+        "return" := CASE WHEN FOUND THEN 0 ELSE 1 END;
+    ELSE
+        "return" := -1;
+    END IF;
+END $$;
+
+-- a line of an import (T04_口座明細), keyed by (Ｎｏ, 明細Ｎｏ)
+CREATE FUNCTION sp_T04_口座明細登録(p_処理フラグ smallint, p_入力担当者コード smallint, p_Ｎｏ int, p_明細Ｎｏ smallint,
+    p_番号 varchar, p_明細区分 varchar, p_取扱日付 varchar, p_起算日 varchar, p_お支払金額 varchar, p_お預り金額 varchar,
+    p_取引区分 varchar, p_摘要 varchar, p_農家顧客コード int, p_取扱日 date, p_支払金額 int, p_預り金額 int,
+    p_確認フラグ smallint, p_区分コード smallint, p_商品コード int, p_商品数量 smallint, p_商品名 varchar,
+    p_入出金区分 smallint, p_伝票Ｎｏ int, p_残高金額 int, OUT "return" int)
+LANGUAGE plpgsql AS $$
+BEGIN
+    IF p_処理フラグ <> 0 OR p_Ｎｏ IS NULL OR p_明細Ｎｏ IS NULL OR p_取扱日 IS NULL THEN
+        "return" := -1; RETURN;
+    END IF;
+    IF EXISTS (SELECT 1 FROM T04_口座明細 WHERE Ｎｏ = p_Ｎｏ AND 明細Ｎｏ = p_明細Ｎｏ) THEN
+        "return" := 2; RETURN;
+    END IF;
+    INSERT INTO T04_口座明細 (Ｎｏ, 明細Ｎｏ, 番号, 明細区分, 取扱日付, 起算日, お支払金額, お預り金額, 取引区分, 摘要,
+        農家顧客コード, 取扱日, 支払金額, 預り金額, 確認フラグ, 区分コード, 商品コード, 商品数量, 商品名, 入出金区分, 伝票Ｎｏ,
+        残高金額, 入力担当者コード)
+    VALUES (p_Ｎｏ, p_明細Ｎｏ, coalesce(p_番号, ''), coalesce(p_明細区分, ''), coalesce(p_取扱日付, ''), coalesce(p_起算日, ''),
+        coalesce(p_お支払金額, ''), coalesce(p_お預り金額, ''), coalesce(p_取引区分, ''), coalesce(p_摘要, ''),
+        coalesce(p_農家顧客コード, 0), p_取扱日, coalesce(p_支払金額, 0), coalesce(p_預り金額, 0), coalesce(p_確認フラグ, 0),
+        coalesce(p_区分コード, 0), coalesce(p_商品コード, 0), coalesce(p_商品数量, 0), coalesce(p_商品名, ''),
+        coalesce(p_入出金区分, 0), coalesce(p_伝票Ｎｏ, 0), coalesce(p_残高金額, 0), coalesce(p_入力担当者コード, 0));
+    "return" := 0;
+END $$;
+
+-- a line's farmer, confirmation, product, quantity and name
+CREATE FUNCTION sp_T04_口座明細更新(p_入力担当者コード smallint, p_Ｎｏ int, p_明細Ｎｏ smallint, p_農家顧客コード int,
+    p_確認フラグ smallint, p_区分コード smallint, p_商品コード int, p_商品数量 smallint, p_商品名 varchar, OUT "return" int)
+LANGUAGE plpgsql AS $$
+BEGIN
+    UPDATE T04_口座明細 SET 農家顧客コード = coalesce(p_農家顧客コード, 0), 確認フラグ = coalesce(p_確認フラグ, 0),
+           区分コード = coalesce(p_区分コード, 0), 商品コード = coalesce(p_商品コード, 0), 商品数量 = coalesce(p_商品数量, 0),
+           商品名 = coalesce(p_商品名, ''), 入力担当者コード = coalesce(p_入力担当者コード, 0), 更新日時 = LOCALTIMESTAMP
+     WHERE Ｎｏ = p_Ｎｏ AND 明細Ｎｏ = p_明細Ｎｏ;
+    "return" := CASE WHEN FOUND THEN 0 ELSE 1 END;
+END $$;
