@@ -189,3 +189,127 @@ BEGIN
      WHERE Ｎｏ = p_Ｎｏ AND 明細Ｎｏ = p_明細Ｎｏ;
     "return" := CASE WHEN FOUND THEN 0 ELSE 1 END;
 END $$;
+
+-- settlements: the billing (T07_請求) and payment (T12_支払) headers, their lines (T08, T13) and
+-- the settlement (T09_仕切); the two headers differ only in the names of five columns
+CREATE SEQUENCE Seq_T07 MINVALUE 10000001 MAXVALUE 999999999;
+CREATE SEQUENCE Seq_T12 MINVALUE 10000001 MAXVALUE 999999999;
+CREATE SEQUENCE Seq_T09 MINVALUE 10000001 MAXVALUE 999999999;
+
+CREATE FUNCTION 請求支払登録(tbl text, seq regclass, cols text[],
+    p_処理フラグ smallint, p_入力担当者コード smallint, p_農家顧客コード int, INOUT p_Ｎｏ int, p_開始日 date,
+    p_前回 int, p_入出金 int, p_繰越金額 int, p_今回取引 int, p_消費税額 int, p_今回 int, p_取引 smallint,
+    p_終了日 date, p_計算実行日時 timestamp, p_課税段階 smallint, p_端数処理 smallint, p_締め日１ smallint,
+    p_締め日２ smallint, p_締め日３ smallint, p_確認フラグ smallint, p_課税金額 int, p_軽減課税金額 int,
+    p_非課税金額 int, p_消費税額課税 int, p_消費税額軽減課税 int, OUT "return" int)
+LANGUAGE plpgsql AS $$
+BEGIN
+    IF p_処理フラグ <> 0 OR p_開始日 IS NULL OR p_終了日 IS NULL THEN "return" := -1; RETURN; END IF;
+    p_Ｎｏ := NextＮｏ(seq);
+    IF p_Ｎｏ IS NULL THEN "return" := -2; RETURN; END IF;
+    EXECUTE format('INSERT INTO %I (Ｎｏ, 農家顧客コード, 開始日, 終了日, %I, %I, 繰越金額, %I, 消費税額, %I, %I,
+            計算実行日時, 課税段階, 端数処理, 締め日１, 締め日２, 締め日３, 確認フラグ, 課税金額, 軽減課税金額, 非課税金額,
+            消費税額課税, 消費税額軽減課税, 入力担当者コード)
+            VALUES ($1, $2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $13, $14, $15, $16, $17, $18, $19, $20, $21, $22, $23, $24)',
+            tbl, cols[1], cols[2], cols[3], cols[4], cols[5])
+        USING p_Ｎｏ, coalesce(p_農家顧客コード, 0), p_開始日, p_終了日, coalesce(p_前回, 0), coalesce(p_入出金, 0),
+              coalesce(p_繰越金額, 0), coalesce(p_今回取引, 0), coalesce(p_消費税額, 0), coalesce(p_今回, 0),
+              coalesce(p_取引, 0), p_計算実行日時, coalesce(p_課税段階, 0), coalesce(p_端数処理, 0), coalesce(p_締め日１, 0),
+              coalesce(p_締め日２, 0), coalesce(p_締め日３, 0), coalesce(p_確認フラグ, 0), coalesce(p_課税金額, 0),
+              coalesce(p_軽減課税金額, 0), coalesce(p_非課税金額, 0), coalesce(p_消費税額課税, 0),
+              coalesce(p_消費税額軽減課税, 0), coalesce(p_入力担当者コード, 0);
+    "return" := 0;
+END $$;
+
+CREATE FUNCTION sp_T07_請求登録(p_処理フラグ smallint, p_入力担当者コード smallint, p_農家顧客コード int, INOUT p_Ｎｏ int,
+    p_開始日 date, p_前回請求 int, p_入金金額 int, p_繰越金額 int, p_今回売上 int, p_消費税額 int, p_今回請求 int,
+    p_販売取引 smallint, p_終了日 date, p_計算実行日時 timestamp, p_課税段階 smallint, p_端数処理 smallint,
+    p_締め日１ smallint, p_締め日２ smallint, p_締め日３ smallint, p_確認フラグ smallint, p_課税金額 int,
+    p_軽減課税金額 int, p_非課税金額 int, p_消費税額課税 int, p_消費税額軽減課税 int, OUT "return" int)
+LANGUAGE sql AS $$
+    SELECT * FROM 請求支払登録('t07_請求', 'seq_t07', ARRAY['前回請求', '入金金額', '今回売上', '今回請求', '販売取引'],
+        p_処理フラグ, p_入力担当者コード, p_農家顧客コード, p_Ｎｏ, p_開始日, p_前回請求, p_入金金額, p_繰越金額, p_今回売上,
+        p_消費税額, p_今回請求, p_販売取引, p_終了日, p_計算実行日時, p_課税段階, p_端数処理, p_締め日１, p_締め日２, p_締め日３,
+        p_確認フラグ, p_課税金額, p_軽減課税金額, p_非課税金額, p_消費税額課税, p_消費税額軽減課税)
+$$;
+
+CREATE FUNCTION sp_T12_支払登録(p_処理フラグ smallint, p_入力担当者コード smallint, p_農家顧客コード int, INOUT p_Ｎｏ int,
+    p_開始日 date, p_前回支払 int, p_出金金額 int, p_繰越金額 int, p_今回仕入 int, p_消費税額 int, p_今回支払 int,
+    p_仕入取引 smallint, p_終了日 date, p_計算実行日時 timestamp, p_課税段階 smallint, p_端数処理 smallint,
+    p_締め日１ smallint, p_締め日２ smallint, p_締め日３ smallint, p_確認フラグ smallint, p_課税金額 int,
+    p_軽減課税金額 int, p_非課税金額 int, p_消費税額課税 int, p_消費税額軽減課税 int, OUT "return" int)
+LANGUAGE sql AS $$
+    SELECT * FROM 請求支払登録('t12_支払', 'seq_t12', ARRAY['前回支払', '出金金額', '今回仕入', '今回支払', '仕入取引'],
+        p_処理フラグ, p_入力担当者コード, p_農家顧客コード, p_Ｎｏ, p_開始日, p_前回支払, p_出金金額, p_繰越金額, p_今回仕入,
+        p_消費税額, p_今回支払, p_仕入取引, p_終了日, p_計算実行日時, p_課税段階, p_端数処理, p_締め日１, p_締め日２, p_締め日３,
+        p_確認フラグ, p_課税金額, p_軽減課税金額, p_非課税金額, p_消費税額課税, p_消費税額軽減課税)
+$$;
+
+-- a line of a billing (T08) or payment (T13) header; 2 when (Ｎｏ, 行番号) exists
+CREATE FUNCTION 明細登録(tbl text, p_処理フラグ smallint, p_Ｎｏ int, p_行番号 int, p_印字区分 smallint, p_日付 date,
+    p_伝票Ｎｏ int, p_商品コード int, p_商品名 varchar, p_数量 int, p_単価 numeric, p_金額 int, p_摘要 varchar,
+    p_単位 varchar, p_消費税区分 smallint, OUT "return" int)
+LANGUAGE plpgsql AS $$
+BEGIN
+    IF p_処理フラグ <> 0 OR p_Ｎｏ IS NULL OR p_行番号 IS NULL THEN "return" := -1; RETURN; END IF;
+    EXECUTE format('INSERT INTO %I (Ｎｏ, 行番号, 印字区分, 日付, 伝票Ｎｏ, 商品コード, 商品名, 数量, 単価, 金額, 摘要, 単位, 消費税区分)
+            VALUES ($1, $2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $13)', tbl)
+        USING p_Ｎｏ, p_行番号, coalesce(p_印字区分, 0), p_日付, coalesce(p_伝票Ｎｏ, 0), coalesce(p_商品コード, 0),
+              coalesce(p_商品名, ''), coalesce(p_数量, 0), coalesce(p_単価, 0), coalesce(p_金額, 0), coalesce(p_摘要, ''),
+              coalesce(p_単位, ''), p_消費税区分;
+    "return" := 0;
+EXCEPTION WHEN unique_violation THEN
+    "return" := 2;
+END $$;
+
+CREATE FUNCTION sp_T08_請求明細登録(p_処理フラグ smallint, p_入力担当者コード smallint, p_Ｎｏ int, p_行番号 int,
+    p_印字区分 smallint, p_日付 date, p_伝票Ｎｏ int, p_商品コード int, p_商品名 varchar, p_数量 int, p_単価 numeric,
+    p_金額 int, p_摘要 varchar, p_単位 varchar, p_消費税区分 smallint, OUT "return" int)
+LANGUAGE sql AS $$
+    SELECT 明細登録('t08_請求明細', p_処理フラグ, p_Ｎｏ, p_行番号, p_印字区分, p_日付, p_伝票Ｎｏ, p_商品コード, p_商品名,
+        p_数量, p_単価, p_金額, p_摘要, p_単位, p_消費税区分)
+$$;
+
+CREATE FUNCTION sp_T13_支払明細登録(p_処理フラグ smallint, p_入力担当者コード smallint, p_Ｎｏ int, p_行番号 int,
+    p_印字区分 smallint, p_日付 date, p_伝票Ｎｏ int, p_商品コード int, p_商品名 varchar, p_数量 int, p_単価 numeric,
+    p_金額 int, p_摘要 varchar, p_単位 varchar, p_消費税区分 smallint, OUT "return" int)
+LANGUAGE sql AS $$
+    SELECT 明細登録('t13_支払明細', p_処理フラグ, p_Ｎｏ, p_行番号, p_印字区分, p_日付, p_伝票Ｎｏ, p_商品コード, p_商品名,
+        p_数量, p_単価, p_金額, p_摘要, p_単位, p_消費税区分)
+$$;
+
+-- the settlement; deleting it also removes the billing and payment it links, with their lines,
+-- so that its period can be calculated again
+CREATE FUNCTION sp_T09_仕切登録(p_処理フラグ smallint, p_入力担当者コード smallint, p_農家顧客コード int, INOUT p_Ｎｏ int,
+    p_開始日 date, p_終了日 date, p_前回仕切 int, p_入出金額 int, p_繰越金額 int, p_今回取引 int, p_消費税額 int,
+    p_今回仕切 int, p_計算実行日時 timestamp, p_販売取引 smallint, p_仕入取引 smallint, p_課税段階 smallint,
+    p_端数処理 smallint, p_締め日１ smallint, p_締め日２ smallint, p_締め日３ smallint, p_確認フラグ smallint,
+    p_請求Ｎｏ int, p_支払Ｎｏ int, p_課税金額 int, p_軽減課税金額 int, p_非課税金額 int, p_消費税額課税 int,
+    p_消費税額軽減課税 int, OUT "return" int)
+LANGUAGE plpgsql AS $$
+DECLARE
+    s T09_仕切%ROWTYPE;
+BEGIN
+    IF p_処理フラグ = 2 THEN
+        DELETE FROM T09_仕切 WHERE Ｎｏ = p_Ｎｏ RETURNING * INTO s;
+        IF NOT FOUND THEN "return" := 1; RETURN; END IF;
+        DELETE FROM T07_請求 WHERE Ｎｏ = s.請求Ｎｏ;
+        DELETE FROM T12_支払 WHERE Ｎｏ = s.支払Ｎｏ;
+        "return" := 0;
+        RETURN;
+    END IF;
+    IF p_処理フラグ <> 0 OR p_開始日 IS NULL OR p_終了日 IS NULL THEN "return" := -1; RETURN; END IF;
+    p_Ｎｏ := NextＮｏ('seq_t09');
+    IF p_Ｎｏ IS NULL THEN "return" := -2; RETURN; END IF;
+    INSERT INTO T09_仕切 (Ｎｏ, 農家顧客コード, 開始日, 終了日, 前回仕切, 入出金額, 繰越金額, 今回取引, 消費税額, 今回仕切,
+        課税金額, 軽減課税金額, 非課税金額, 消費税額課税, 消費税額軽減課税, 請求Ｎｏ, 支払Ｎｏ, 販売取引, 仕入取引, 課税段階,
+        端数処理, 締め日１, 締め日２, 締め日３, 確認フラグ, 計算実行日時, 入力担当者コード)
+    VALUES (p_Ｎｏ, coalesce(p_農家顧客コード, 0), p_開始日, p_終了日, coalesce(p_前回仕切, 0), coalesce(p_入出金額, 0),
+        coalesce(p_繰越金額, 0), coalesce(p_今回取引, 0), coalesce(p_消費税額, 0), coalesce(p_今回仕切, 0),
+        coalesce(p_課税金額, 0), coalesce(p_軽減課税金額, 0), coalesce(p_非課税金額, 0), coalesce(p_消費税額課税, 0),
+        coalesce(p_消費税額軽減課税, 0), coalesce(p_請求Ｎｏ, 0), coalesce(p_支払Ｎｏ, 0), coalesce(p_販売取引, 0),
+        coalesce(p_仕入取引, 0), coalesce(p_課税段階, 0), coalesce(p_端数処理, 0), coalesce(p_締め日１, 0),
+        coalesce(p_締め日２, 0), coalesce(p_締め日３, 0), coalesce(p_確認フラグ, 0), p_計算実行日時,
+        coalesce(p_入力担当者コード, 0));
+    "return" := 0;
+END $$;

@@ -860,11 +860,11 @@ Public Class frmSikiri
                                 .Add("@ncd", SqlDbType.Int).Value = clsS.NoukaCode
                                 .Add("@sday", SqlDbType.[Date]).Value = clsS.DayEnd
                             End With
-                            ' Any settlement ending after the chosen date aborts this customer. A
-                            ' later period would otherwise be calculated again on top of it.
+                            ' Any settlement ending on or after the chosen date aborts this
+                            ' customer. That period would otherwise be calculated again on top of it.
                             .CommandText = String.Format("{0}; " +
                                         "select MAX([終了日]) from [T09_仕切] " +
-                                        "where ([農家顧客コード]=@ncd) and ([終了日]>@sday);", SQLSetString)
+                                        "where ([農家顧客コード]=@ncd) and ([終了日]>=@sday);", SQLSetString)
                             Dim ret As Object = .ExecuteScalar
                             If ret IsNot Nothing AndAlso ret IsNot DBNull.Value Then
                                 '既に仕切計算済み

@@ -10,6 +10,8 @@ Public Module Program
     Public DefaultCatalog As String = "資金DB"
 
     Public Sub Main(args As String())
+        ' 0001-01-01 is a date the program sends and reads back, not PostgreSQL's -infinity.
+        AppContext.SetSwitch("Npgsql.DisableDateTimeInfinityConversions", True)
         Dim port = 14330
         For k = 0 To args.Length - 2
             Select Case args(k)
