@@ -58,3 +58,21 @@ LANGUAGE sql STABLE AS $$
       LEFT JOIN 圃場DB.M_NOUKA AS N ON N.データブロックID = L.データブロックID AND N.NID = L.NID
      WHERE D.ID = p_pid
 $$;
+
+-- account p_koza's balance at the end of day p_day, as 口座情報一覧 runs it: the latest recorded
+-- balance on or before the day (which comes before that day's movements), plus receipts and
+-- deposit lines, less payments and withdrawal lines, from then through the day
+CREATE FUNCTION uf_口座残高取得(p_koza int, p_day date) RETURNS int
+LANGUAGE sql STABLE AS $$
+    WITH base AS (
+        SELECT coalesce((SELECT Z.日付 FROM T05_口座残高 AS Z WHERE Z.口座コード = p_koza AND Z.日付 <= p_day
+                         ORDER BY Z.日付 DESC LIMIT 1), '0001-01-01'::date) AS since,
+               coalesce((SELECT Z.残高金額 FROM T05_口座残高 AS Z WHERE Z.口座コード = p_koza AND Z.日付 <= p_day
+                         ORDER BY Z.日付 DESC LIMIT 1), 0) AS amount)
+    SELECT (base.amount
+        + coalesce((SELECT sum(N.金額) FROM T02_入金 AS N WHERE N.口座コード = p_koza AND N.日付 BETWEEN base.since AND p_day), 0)
+        - coalesce((SELECT sum(S.金額) FROM T11_出金 AS S WHERE S.口座コード = p_koza AND S.日付 BETWEEN base.since AND p_day), 0)
+        + coalesce((SELECT sum(M.預り金額 - M.支払金額) FROM T04_口座明細 AS M JOIN T03_口座 AS H ON H.Ｎｏ = M.Ｎｏ
+                     WHERE H.口座コード = p_koza AND M.取扱日 BETWEEN base.since AND p_day), 0))::int
+      FROM base
+$$;

@@ -313,3 +313,33 @@ BEGIN
         coalesce(p_入力担当者コード, 0));
     "return" := 0;
 END $$;
+
+-- recorded account balances (T05_口座残高), keyed by (口座コード, 日付); 1 and 2 find the row by
+-- the old key, and 2 (KeyExists) answers a new key that is taken
+CREATE FUNCTION sp_T05_口座残高登録(p_処理フラグ smallint, p_入力担当者コード smallint, p_旧口座コード int, p_旧日付 date,
+    p_口座コード int, p_日付 date, p_残高金額 int, p_摘要 varchar, OUT "return" int)
+LANGUAGE plpgsql AS $$
+BEGIN
+    IF p_処理フラグ = 2 THEN
+        DELETE FROM T05_口座残高 WHERE 口座コード = p_旧口座コード AND 日付 = p_旧日付;
+        "return" := CASE WHEN FOUND THEN 0 ELSE 1 END;
+        RETURN;
+    END IF;
+    IF p_日付 IS NULL OR p_口座コード IS NULL OR p_処理フラグ NOT IN (0, 1) THEN "return" := -1; RETURN; END IF;
+    IF p_処理フラグ = 1 AND NOT EXISTS (SELECT 1 FROM T05_口座残高 WHERE 口座コード = p_旧口座コード AND 日付 = p_旧日付) THEN
+        "return" := 1; RETURN;
+    END IF;
+    IF EXISTS (SELECT 1 FROM T05_口座残高 WHERE 口座コード = p_口座コード AND 日付 = p_日付
+               AND NOT (p_処理フラグ = 1 AND 口座コード = p_旧口座コード AND 日付 = p_旧日付)) THEN
+        "return" := 2; RETURN;
+    END IF;
+    IF p_処理フラグ = 0 THEN
+        INSERT INTO T05_口座残高 (口座コード, 日付, 残高金額, 摘要, 入力担当者コード)
+        VALUES (p_口座コード, p_日付, coalesce(p_残高金額, 0), coalesce(p_摘要, ''), coalesce(p_入力担当者コード, 0));
+    ELSE
+        UPDATE T05_口座残高 SET 口座コード = p_口座コード, 日付 = p_日付, 残高金額 = coalesce(p_残高金額, 0),
+               摘要 = coalesce(p_摘要, ''), 入力担当者コード = coalesce(p_入力担当者コード, 0), 更新日時 = LOCALTIMESTAMP
+         WHERE 口座コード = p_旧口座コード AND 日付 = p_旧日付;
+    END IF;
+    "return" := 0;
+END $$;

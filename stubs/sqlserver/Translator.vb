@@ -223,7 +223,7 @@ Public Module Translator
                 depth -= 1
             ElseIf depth = 0 Then
                 Dim m = separator.Match(s, i)
-                If m.Success AndAlso m.Index = i AndAlso (i = 0 OrElse Not IsWordChar(s(i - 1))) Then
+                If m.Success AndAlso (Not IsWordChar(c) OrElse i = 0 OrElse Not IsWordChar(s(i - 1))) Then
                     parts.Add(s.Substring(start, i - start))
                     i += m.Length : start = i
                     Continue While
