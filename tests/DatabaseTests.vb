@@ -3,10 +3,14 @@ Imports System.IO
 ''' <summary>What the screens read and write through the SQL Server stand-in.</summary>
 Public Class DatabaseTests
 
-    Private Shared Sub SeedFunds()
-        For Each t In {"T01_売上", "T10_仕入", "T02_入金", "T11_出金"}
-            StandIn.Exec($"delete from [{t}] where [Ｎｏ] between 90000001 and 90000099;")
+    Friend Shared Sub EmptyFunds()
+        For Each t In {"T04_口座明細", "T03_口座", "T09_仕切", "T07_請求", "T12_支払", "T01_売上", "T10_仕入", "T02_入金", "T11_出金"}
+            StandIn.Exec($"delete from [{t}];")
         Next
+    End Sub
+
+    Private Shared Sub SeedFunds()
+        EmptyFunds()
         StandIn.Exec("insert into [T01_売上] ([Ｎｏ],[日付],[農家顧客コード],[口座コード],[消費税率],[区分コード],[商品コード],[商品名],[単価],[数量],[金額],[消費税区分],[摘要]) values (90000001,@p0,101,1,10,0,1,N'化成肥料',2500,2,5000,1,N'売上A');", New Date(2026, 11, 1))
         StandIn.Exec("insert into [T10_仕入] ([Ｎｏ],[日付],[農家顧客コード],[口座コード],[消費税率],[区分コード],[商品コード],[商品名],[単価],[数量],[金額],[消費税区分],[摘要]) values (90000002,@p0,102,2,8,3,1,N'米',3500,1,3500,3,N'仕入B');", New Date(2026, 11, 2))
         StandIn.Exec("insert into [T02_入金] ([Ｎｏ],[農家顧客コード],[口座コード],[日付],[入金区分],[金額],[摘要]) values (90000003,101,1,@p0,2,5000,N'入金C');", New Date(2026, 11, 3))
@@ -14,7 +18,7 @@ Public Class DatabaseTests
     End Sub
 
     Private Shared Function Listed(f As frmSikin) As String()
-        Return f.DS.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("備考"))).Where(Function(s) s.Length = 3).OrderBy(Function(s) s).ToArray()
+        Return f.DS.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("備考"))).OrderBy(Function(s) s).ToArray()
     End Function
 
     Private Shared Sub Reload(f As frmSikin)

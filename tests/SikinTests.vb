@@ -3,9 +3,7 @@ Public Class SikinTests
 
     ''' <summary>Empties the funds tables the screen lists, then opens it with its list loaded.</summary>
     Friend Shared Function Open() As frmSikin
-        For Each t In {"T04_口座明細", "T03_口座", "T09_仕切", "T07_請求", "T12_支払", "T01_売上", "T10_仕入", "T02_入金", "T11_出金"}
-            StandIn.Exec($"delete from [{t}];")
-        Next
+        DatabaseTests.EmptyFunds()
         StandIn.UseSettings()
         Dim f As New frmSikin
         f.Show()
