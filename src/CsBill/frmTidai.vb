@@ -671,11 +671,11 @@ Public Class frmTidai
         If Me.BS.Count > 0 Then
             Me.Button6.Enabled = True
             Me.Button7.Enabled = True
-            Me.Button10.Enabled = True
+            Me.Button1.Enabled = True
         Else
             Me.Button6.Enabled = False
             Me.Button7.Enabled = False
-            Me.Button10.Enabled = False
+            Me.Button1.Enabled = False
         End If
 
         If Me.Button8.Text = "選択" Then
