@@ -76,3 +76,43 @@ LANGUAGE sql STABLE AS $$
                      WHERE H.口座コード = p_koza AND M.取扱日 BETWEEN base.since AND p_day), 0))::int
       FROM base
 $$;
+
+-- a slip as 入金申込書 (p_kub 1, sale T01_売上) or 払戻請求書 (p_kub 2, purchase T10_仕入) prints
+-- it: amount, product code, quantity, then the farmer's account number, postcode and address,
+-- address line 2, name, phone, and two spare lines
+CREATE FUNCTION uf_バーコード伝票取得(p_kub smallint, p_no int)
+RETURNS TABLE (区分 smallint, Ｎｏ int, 金額 int, 商品コード int, 数量 int, 口座番号 varchar, 郵便番号 varchar,
+               住所1 varchar, 住所2 varchar, 農家名 varchar, TEL varchar, 予備1 varchar, 予備2 varchar)
+LANGUAGE sql STABLE AS $$
+    SELECT p_kub, T.Ｎｏ, T.金額, T.商品コード, T.数量, N.口座番号, N.郵便番号, N.住所1, N.住所2, N.農家名, N.TEL,
+           NULL::varchar, NULL::varchar
+      FROM (SELECT * FROM T01_売上 WHERE p_kub = 1 UNION ALL SELECT * FROM T10_仕入 WHERE p_kub = 2) AS T
+      LEFT JOIN 圃場DB.M_NOUKA AS N ON N.NID = T.農家顧客コード
+     WHERE T.Ｎｏ = p_no
+     LIMIT 1
+$$;
+
+-- the header of a settlement statement: the settlement, its 請求 and 支払, the customer's name
+-- and address and the own company's, in the order 仕切書 reads them
+CREATE FUNCTION uf_仕切書取得(p_no int, p_bid text)
+RETURNS TABLE (Ｎｏ int, 農家顧客コード int, 終了日 date, 前回仕切 int, 消費税額 int, 今回仕切 int,
+               前回請求 int, 入金金額 int, 請求繰越金額 int, 今回売上 int, 請求消費税額 int, 今回請求 int,
+               前回支払 int, 出金金額 int, 支払繰越金額 int, 今回仕入 int, 支払消費税額 int, 今回支払 int,
+               課税段階 smallint, 端数処理 smallint, 農家名 varchar, 郵便番号 varchar, 住所1 varchar, 住所2 varchar,
+               会社名 varchar, 会社郵便番号 varchar, 会社住所1a varchar, 会社住所1b varchar, 会社住所2 varchar,
+               会社住所3 varchar, 会社TEL varchar, 会社FAX varchar, 消費税額課税 int, 消費税額軽減課税 int,
+               請求消費税額課税 int, 請求消費税額軽減課税 int, 支払消費税額課税 int, 支払消費税額軽減課税 int)
+LANGUAGE sql STABLE AS $$
+    SELECT S.Ｎｏ, S.農家顧客コード, S.終了日, S.前回仕切, S.消費税額, S.今回仕切,
+           B.前回請求, B.入金金額, B.繰越金額, B.今回売上, B.消費税額, B.今回請求,
+           P.前回支払, P.出金金額, P.繰越金額, P.今回仕入, P.消費税額, P.今回支払,
+           S.課税段階, S.端数処理, N.農家名, N.郵便番号, N.住所1, N.住所2,
+           J.会社名, J.郵便番号, J.住所1a, J.住所1b, J.住所2, J.住所3, J.TEL, J.FAX,
+           S.消費税額課税, S.消費税額軽減課税, B.消費税額課税, B.消費税額軽減課税, P.消費税額課税, P.消費税額軽減課税
+      FROM T09_仕切 AS S
+      LEFT JOIN T07_請求 AS B ON B.Ｎｏ = S.請求Ｎｏ
+      LEFT JOIN T12_支払 AS P ON P.Ｎｏ = S.支払Ｎｏ
+      LEFT JOIN 圃場DB.M_NOUKA AS N ON N.NID = S.農家顧客コード AND rtrim(N.データブロックID) = rtrim(p_bid)
+      LEFT JOIN 圃場DB.M_JISYA AS J ON rtrim(J.データブロックID) = rtrim(p_bid)
+     WHERE S.Ｎｏ = p_no
+$$;

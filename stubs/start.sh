@@ -1,7 +1,8 @@
 #!/usr/bin/env bash
 # Builds and starts the stand-ins: PMS's StockIO.dll and Config.exe (built into stubs/PMSFolder, the
-# PMSFolder of stubs/CsBill.exe.xml), then the SQL Server stand-in: PostgreSQL (creating and loading
-# the database csbill on first use, or again with --reset) and the TDS listener on
+# PMSFolder of stubs/CsBill.exe.xml); the printer, CUPS with a cups-pdf queue "PDF" (the default,
+# writing into ~/PDF); then the SQL Server stand-in: PostgreSQL (creating and loading the database
+# csbill on first use, or again with --reset) and the TDS listener on
 # 127.0.0.1:${CSBILL_SQL_PORT:-14330}.
 set -euo pipefail
 here=$(cd "$(dirname "$0")" && pwd)
@@ -11,6 +12,10 @@ port=${CSBILL_SQL_PORT:-14330}
 for p in StockIO Config; do
     dotnet build "$here/$p/$p.vbproj" -o "$here/PMSFolder" -v q -nologo >/dev/null
 done
+
+pgrep -x cupsd >/dev/null || cupsd
+lpstat -v PDF >/dev/null 2>&1 || lpadmin -p PDF -E -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd 2>/dev/null
+lpadmin -d PDF
 
 pg_lsclusters -h | while read -r ver cluster _ status _; do
     [ "$status" = online ] || pg_ctlcluster "$ver" "$cluster" start
