@@ -1,5 +1,6 @@
 #!/usr/bin/env bash
-# Builds and starts the stand-ins: PMS's StockIO.dll and Config.exe (built into stubs/PMSFolder, the
+# Builds and starts the stand-ins, after mapping the fonts the program names (stubs/fonts.conf):
+# PMS's StockIO.dll and Config.exe (built into stubs/PMSFolder, the
 # PMSFolder of stubs/CsBill.exe.xml); the printer, CUPS with a cups-pdf queue "PDF" (the default,
 # writing into ~/PDF); then the SQL Server stand-in: PostgreSQL (creating and loading the database
 # csbill on first use, or again with --reset) and the TDS listener on
@@ -12,6 +13,9 @@ port=${CSBILL_SQL_PORT:-14330}
 for p in StockIO Config; do
     dotnet build "$here/$p/$p.vbproj" -o "$here/PMSFolder" -v q -nologo >/dev/null
 done
+
+# the fonts the program names, as the IPA fonts
+cmp -s "$here/fonts.conf" /etc/fonts/conf.d/65-csbill.conf || { cp "$here/fonts.conf" /etc/fonts/conf.d/65-csbill.conf; fc-cache; }
 
 pgrep -x cupsd >/dev/null || cupsd
 lpstat -v PDF >/dev/null 2>&1 || lpadmin -p PDF -E -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd 2>/dev/null

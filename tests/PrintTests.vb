@@ -47,9 +47,9 @@ Public Class PrintTests
                        Dim before = Pdfs()
                        PrintPage3(f, f.Button2, "申込書1", "申込書2")
                        Dim forms = Printed(before, 2)
-                       Assert.Contains("山田太郎", forms(0)(0))
-                       Assert.Contains("TEL011-000-0001", forms(0)(0))
-                       Assert.Contains("佐藤花子", forms(1)(0))
+                       ' the name and address lines (the lines overlap on Mono, so their text comes out interleaved)
+                       Assert.All({"山田", "太郎", "TEL011-000-0001", "〒100-0001"}, Sub(t) Assert.Contains(t, forms(0)(0)))
+                       Assert.All({"佐藤", "花子", "TEL0166-00-0002"}, Sub(t) Assert.Contains(t, forms(1)(0)))
 
                        CsBillCommonClass.MyXMLData.PrinterName_Nyukin = ""
                        before = Pdfs()
@@ -71,8 +71,7 @@ Public Class PrintTests
                        Dim before = Pdfs()
                        PrintPage3(f, f.Button3, "請求書1")
                        Dim forms = Printed(before, 1)
-                       Assert.Contains("佐藤花子", forms(0)(0))
-                       Assert.Contains("北海道旭川市", forms(0)(0))
+                       Assert.All({"佐藤", "花子", "TEL0166-00-0002"}, Sub(t) Assert.Contains(t, forms(0)(0)))
                    End Using
                End Sub)
     End Sub
