@@ -34,7 +34,7 @@ Public Class DatabaseTests
                    StandIn.UseSettings()
                    Using f As New frmSikin
                        f.Show()
-                       Assert.True(Ui.WaitFor(Function() Not CBool(Priv.Get(f, "first")) AndAlso Not CBool(Priv.Get(f, "Progress"))))
+                       Keys_.Ready(f)
                        Assert.Empty(Ui.Messages)
                        Reload(f)
                        Assert.Equal({"仕入B", "入金C", "出金D", "売上A"}, Listed(f))
@@ -102,7 +102,7 @@ Public Class DatabaseTests
                        End Using
                        Using f As New frmSikin
                            f.Show()
-                           Assert.True(Ui.WaitFor(Function() Not CBool(Priv.Get(f, "first")) AndAlso Not CBool(Priv.Get(f, "Progress"))))
+                           Keys_.Ready(f)
                            Reload(f)
                            f.BS.Position = f.DS.Tables(0).Rows.IndexOf(f.DS.Tables(0).Rows.Cast(Of DataRow).First(Function(r) CStr(r("備考")) = "売上A"))
                            Priv.Set(f, "BackgroundMode", Priv.Enum_(GetType(frmSikin), "ENUM_BACKGROUND", "UpdateFlag"))
@@ -126,7 +126,7 @@ Public Class SetteiTests
                        StandIn.UseSettings()
                        Using f As New frmSettei
                            f.Show()
-                           Assert.True(Ui.WaitFor(Function() Not CBool(Priv.Get(f, "first")) AndAlso Not CBool(Priv.Get(f, "Progress"))), "settei")
+                           Keys_.Ready(f)
                            Dim blocks = CType(f.LComboBox1.DataSource, List(Of ElreNix.LComboData))
                            Assert.Contains(blocks, Function(b) b.Disp = "みどり営農組合")
 

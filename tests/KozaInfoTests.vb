@@ -10,7 +10,7 @@ Public Class KozaInfoTests
         Dim f As New frmKozaInfo
         AddHandler f.OpenForm, Sub(o, e) e.frm.Show(f)
         f.Show()
-        Assert.True(Ui.WaitFor(Function() Not CBool(Priv.Get(f, "first")) AndAlso Not CBool(Priv.Get(f, "Progress"))), "ready: " & String.Join(" | ", Ui.Messages))
+        Keys_.Ready(f)
         Return f
     End Function
 
@@ -43,7 +43,7 @@ Public Class KozaInfoTests
                        Keys_.Press(f, f.Button7)
                        Assert.True(Ui.WaitFor(Function() Ui.Open(Of frmKozaZandaka)() IsNot Nothing))
                        Dim z = Ui.Open(Of frmKozaZandaka)()
-                       Assert.True(Ui.WaitFor(Function() Not CBool(Priv.Get(z, "first")) AndAlso Not CBool(Priv.Get(z, "Progress"))))
+                       Keys_.Ready(z)
                        ' entering the panel loads the list first
                        z.LComboBox2.Focus()
                        Assert.True(Ui.WaitFor(Function() Not CBool(Priv.Get(z, "Progress")) AndAlso CBool(Priv.Get(z, "getFlag"))), "panel")

@@ -18,7 +18,7 @@ Public Class KozaTests
     Friend Shared Function OpenKoza() As frmKoza
         Dim f As New frmKoza
         f.Show()
-        Assert.True(Ui.WaitFor(Function() Not CBool(Priv.Get(f, "first")) AndAlso Not CBool(Priv.Get(f, "Progress"))), "ready: " & String.Join(" | ", Ui.Messages))
+        Keys_.Ready(f)
         Return f
     End Function
 
@@ -168,7 +168,7 @@ Public Class KozaTests
                    End Using
                    Using f As New frmSikin
                        f.Show()
-                       Assert.True(Ui.WaitFor(Function() Not CBool(Priv.Get(f, "first")) AndAlso Not CBool(Priv.Get(f, "Progress"))))
+                       Keys_.Ready(f)
                        SikinTests.Reload(f)
                        Assert.Equal(3, f.DS.Tables(0).Rows.Cast(Of DataRow).Count(Function(r) CInt(r("区分コード")) = 5))
 

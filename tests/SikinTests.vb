@@ -7,7 +7,7 @@ Public Class SikinTests
         StandIn.UseSettings()
         Dim f As New frmSikin
         f.Show()
-        Assert.True(Ui.WaitFor(Function() Not CBool(Priv.Get(f, "first")) AndAlso Not CBool(Priv.Get(f, "Progress"))), "ready: " & String.Join(" | ", Ui.Messages))
+        Keys_.Ready(f)
         Reload(f)
         Return f
     End Function
@@ -56,6 +56,18 @@ Public Class SikinTests
         Keys_.Pick(f.LComboBox4, kind)
         Keys_.Type(f.LTextBox11, amount)
         Keys_.Type(f.LTextBox12, memo)
+    End Sub
+
+    ''' <summary>A sale of 5,000 and a purchase of 600, a receipt of 9,000 and a payment of 100, with these memos.</summary>
+    Friend Shared Sub EnterOneOfEach(f As frmSikin, sale As String, purchase As String, receipt As String, payment As String)
+        NewSale(f, f.Button2, "101", "0", "1", "2", sale)
+        Keys_.Press(f, f.Button10)
+        NewSale(f, f.Button4, "102", "0", "2", "1", purchase)
+        Keys_.Press(f, f.Button10)
+        NewReceipt(f, f.Button3, "101", 1, 1S, "9000", receipt)
+        Keys_.Press(f, f.Button10)
+        NewReceipt(f, f.Button5, "102", 2, 1S, "100", payment)
+        Keys_.Press(f, f.Button10)
     End Sub
 
     <Fact>
@@ -225,14 +237,7 @@ Public Class SikinTests
     Public Sub KindBoxesFilterTheListAndAHeaderClickSortsIt()
         Ui.Run(Sub()
                    Using f = Open()
-                       NewSale(f, f.Button2, "101", "0", "1", "2", "売上2袋")
-                       Keys_.Press(f, f.Button10)
-                       NewSale(f, f.Button4, "102", "0", "2", "1", "仕入1袋")
-                       Keys_.Press(f, f.Button10)
-                       NewReceipt(f, f.Button3, "101", 1, 1S, "9000", "入金9000")
-                       Keys_.Press(f, f.Button10)
-                       NewReceipt(f, f.Button5, "102", 2, 1S, "100", "出金100")
-                       Keys_.Press(f, f.Button10)
+                       EnterOneOfEach(f, "売上2袋", "仕入1袋", "入金9000", "出金100")
                        Dim memos = Function() f.DS.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("備考"))).OrderBy(Function(x) x).ToArray()
                        Assert.Equal(4, memos().Length)
                        f.LCheckBox1.Checked = False
@@ -253,14 +258,7 @@ Public Class SikinTests
     Public Sub YayoiExportWritesOneJournalLinePerTickedEntryInShiftJis()
         Ui.Run(Sub()
                    Using f = Open()
-                       NewSale(f, f.Button2, "101", "0", "1", "2", "弥生売上")
-                       Keys_.Press(f, f.Button10)
-                       NewSale(f, f.Button4, "102", "0", "2", "1", "弥生仕入")
-                       Keys_.Press(f, f.Button10)
-                       NewReceipt(f, f.Button3, "101", 1, 1S, "9000", "弥生入金")
-                       Keys_.Press(f, f.Button10)
-                       NewReceipt(f, f.Button5, "102", 2, 1S, "100", "弥生出金")
-                       Keys_.Press(f, f.Button10)
+                       EnterOneOfEach(f, "弥生売上", "弥生仕入", "弥生入金", "弥生出金")
                        For Each m In {"弥生売上", "弥生仕入", "弥生入金", "弥生出金"}
                            Tick(f, m)
                        Next

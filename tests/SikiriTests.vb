@@ -35,7 +35,7 @@ Public Class SikiriTests
     Friend Shared Function OpenSikiri() As frmSikiri
         Dim s As New frmSikiri
         s.Show()
-        Assert.True(Ui.WaitFor(Function() Not CBool(Priv.Get(s, "first")) AndAlso Not CBool(Priv.Get(s, "Progress"))), "ready: " & String.Join(" | ", Ui.Messages))
+        Keys_.Ready(s)
         Return s
     End Function
 
@@ -104,7 +104,7 @@ Public Class SikiriTests
                        Keys_.Press(s, s.Button7)
                        Assert.True(Ui.WaitFor(Function() Ui.Open(Of frmSikiriMeisai)() IsNot Nothing))
                        Dim m = Ui.Open(Of frmSikiriMeisai)()
-                       Assert.True(Ui.WaitFor(Function() Not CBool(Priv.Get(m, "first")) AndAlso Not CBool(Priv.Get(m, "Progress"))))
+                       Keys_.Ready(m)
                        Ui.Pump(500)
                        Dim d = Function(k As Integer) CType(Priv.Get(m, "LabelD" & k), Label).Text
                        ' 請求: previous, received, carried over, this period, tax 10 %, billed; tax 8 %

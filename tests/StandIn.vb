@@ -96,6 +96,11 @@ Public NotInheritable Class Keys_
         Priv.Call(c, "OnValidating", New ComponentModel.CancelEventArgs())
     End Sub
 
+    ''' <summary>Waits until a screen has shown and finished its first loading.</summary>
+    Public Shared Sub Ready(f As Form)
+        Assert.True(Ui.WaitFor(Function() Not CBool(Priv.Get(f, "first")) AndAlso Not CBool(Priv.Get(f, "Progress"))), f.Name & " ready: " & String.Join(" | ", Ui.Messages))
+    End Sub
+
     ''' <summary>Presses a function key's button and waits for the screen's background work.</summary>
     Public Shared Sub Press(f As frmBase, b As Button, Optional ms As Integer = 15000)
         b.PerformClick()

@@ -6,7 +6,7 @@ Public Class TidaiTests
         StandIn.UseSettings()
         Dim f As New frmTidai
         f.Show()
-        Assert.True(Ui.WaitFor(Function() Not CBool(Priv.Get(f, "first")) AndAlso Not CBool(Priv.Get(f, "Progress"))), "ready: " & String.Join(" | ", Ui.Messages))
+        Keys_.Ready(f)
         Return f
     End Function
 
