@@ -49,7 +49,6 @@ Public Class Session
 
     Private Sub Prelogin()
         ' VERSION, ENCRYPTION (not supported), INSTOPT, THREADID, MARS
-        Dim opts As New List(Of Byte())
         Dim data As New List(Of Byte()) From {New Byte() {16, 0, 0, 0, 0, 0}, New Byte() {2}, New Byte() {0}, New Byte() {}, New Byte() {0}}
         Dim offset = data.Count * 5 + 1
         For k = 0 To data.Count - 1
@@ -201,7 +200,7 @@ Public Class Session
             w.U8(&H79) : w.I32(ret)
             For Each p In ps.Where(Function(x) x.Output)
                 w.U8(&HAC) : w.U16(p.Ordinal) : w.BVarChar(p.Name) : w.U8(1) : w.I32(0) : w.U16(1)
-                Dim ti = If(p.Info.Type = TypIntN, New TypeInfo With {.Type = TypIntN, .Length = p.Info.Length}, TypeInfo.FromPostgres("text", Nothing, 0))
+                Dim ti = If(p.Info.Type = TypIntN, New TypeInfo With {.Type = TypIntN, .Length = p.Info.Length}, TypeInfo.FromPostgres("text", 0))
                 ti.Write(w) : ti.WriteValue(w, p.Value)
             Next
             w.Done(&HFE, 0)
@@ -235,16 +234,13 @@ Public Class Session
 
     ''' <summary>Runs a batch: each statement's rows go back as one result set, an error as SQL Server's error.</summary>
     Private Sub Execute(text As String, ps As Dictionary(Of String, Param), doneToken As Byte)
-        Dim statements As List(Of PgStatement)
-        statements = Translate(text, names)
-        For Each st In statements
+        For Each st In Translate(text, names)
             Try
                 Using cmd = MakeCommand(st.Sql, st, ps)
                     If Regex.IsMatch(st.Sql, "\bunion\s+all\b", RegexOptions.IgnoreCase) Then cmd.CommandText = TypeUnionNulls(st, ps)
                     Using rd = cmd.ExecuteReader()
                         If rd.FieldCount > 0 Then
-                            SendRows(rd)
-                            w.Done(doneToken, &H11, rowsSent)
+                            w.Done(doneToken, &H11, SendRows(rd))
                         Else
                             w.Done(doneToken, &H11, Math.Max(rd.RecordsAffected, 0))
                         End If
@@ -270,9 +266,8 @@ Public Class Session
         Return cmd
     End Function
 
-    Private rowsSent As Long
-
-    Private Sub SendRows(rd As NpgsqlDataReader)
+    ''' <summary>Sends a result set; returns its row count.</summary>
+    Private Function SendRows(rd As NpgsqlDataReader) As Long
         Dim n = rd.FieldCount
         Dim rows As New List(Of Object())
         While rd.Read()
@@ -294,7 +289,7 @@ Public Class Session
                 Next
                 typeName = "numeric"
             End If
-            types(k) = TypeInfo.FromPostgres(typeName, rd.GetFieldType(k), scale)
+            types(k) = TypeInfo.FromPostgres(typeName, scale)
             w.I32(0) : w.U16(1)
             types(k).Write(w)
             Dim colName = rd.GetName(k)
@@ -309,8 +304,8 @@ Public Class Session
                 types(k).WriteValue(w, row(k))
             Next
         Next
-        rowsSent = rows.Count
-    End Sub
+        Return rows.Count
+    End Function
 
     Private Sub SendError(ex As PostgresException)
         Dim number = 50000

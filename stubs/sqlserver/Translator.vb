@@ -110,7 +110,7 @@ Public Module Translator
             If t.K = Kind.Other AndAlso t.Text = "(" Then depth += 1
             If t.K = Kind.Other AndAlso t.Text = ")" Then depth -= 1
             If t.K = Kind.Other AndAlso t.Text = ";" AndAlso depth = 0 Then
-                Dim st = Rewrite(current.Where(Function(x) True).ToList())
+                Dim st = Rewrite(current.ToList())
                 If st IsNot Nothing Then result.Add(st)
                 current.Clear()
             Else

@@ -136,7 +136,7 @@ Public Class TypeInfo
     End Function
 
     ''' <summary>The TDS type a PostgreSQL result column is sent as.</summary>
-    Public Shared Function FromPostgres(typeName As String, clr As Type, scale As Integer) As TypeInfo
+    Public Shared Function FromPostgres(typeName As String, scale As Integer) As TypeInfo
         Select Case typeName
             Case "smallint" : Return New TypeInfo With {.Type = TypIntN, .Length = 2}
             Case "integer" : Return New TypeInfo With {.Type = TypIntN, .Length = 4}
