@@ -139,6 +139,12 @@ Public Class SetteiTests
                            Ui.Open(Of dlgSyain)().Close()
                            Ui.Pump(200)
 
+                           ' F8 on the log folder opens a folder browser
+                           f.LTextBox3.Focus()
+                           Priv.Set(f, "ActiveInput", f.LTextBox3)
+                           Priv.Call(f, "SelectWindow")
+                           Assert.Contains("dialog:", Ui.Messages.Last())
+
                            f.LTextBox3.Text = logDir
                            f.LTextBox8.Text = logDir
                            f.Button1.PerformClick()
