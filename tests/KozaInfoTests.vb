@@ -4,8 +4,8 @@ Imports System.Reflection
 Public Class KozaInfoTests
 
     Private Shared Function OpenInfo() As frmKozaInfo
-        Using s = SikinTests.Open()
-        End Using
+        DatabaseTests.EmptyFunds()
+        StandIn.UseSettings()
         StandIn.Exec("delete from [T05_口座残高];")
         Dim f As New frmKozaInfo
         AddHandler f.OpenForm, Sub(o, e) e.frm.Show(f)

@@ -89,8 +89,8 @@ Public Class KozaTests
     <Fact>
     Public Sub DeletingAnImportRemovesItsLinesAndAsksInASettledPeriod()
         Ui.Run(Sub()
-                   Using s = SikinTests.Open()
-                   End Using
+                   DatabaseTests.EmptyFunds()
+                   StandIn.UseSettings()
                    Dim day = $"{Today.Month}月{Today.Day}日"
                    Using f = OpenKoza()
                        Import(f, Statement($"1,振込,{day},{day},,1000,振込,一件目", $"2,支払,{day},{day},500,,引落,二件目"), "削除用")
@@ -115,8 +115,8 @@ Public Class KozaTests
     <Fact>
     Public Sub MeisaiListsTheLinesAndStoresAssignedFarmerProductAndConfirmation()
         Ui.Run(Sub()
-                   Using s = SikinTests.Open()
-                   End Using
+                   DatabaseTests.EmptyFunds()
+                   StandIn.UseSettings()
                    Dim day = $"{Today.Month}月{Today.Day}日"
                    Using f = OpenKoza()
                        AddHandler f.OpenForm, Sub(o, e) e.frm.Show(f)
@@ -160,8 +160,8 @@ Public Class KozaTests
     <Fact>
     Public Sub SikinTurnsAssignedBankLinesIntoSalesAndPurchases()
         Ui.Run(Sub()
-                   Using s = SikinTests.Open()
-                   End Using
+                   DatabaseTests.EmptyFunds()
+                   StandIn.UseSettings()
                    Dim day = $"{Today.Month}月{Today.Day}日"
                    Using f = OpenKoza()
                        Import(f, Statement($"1,振込,{day},{day},,1000,振込,農家なし", $"2,振込,{day},{day},,5000,振込,売上にする", $"3,支払,{day},{day},600,,引落,仕入にする"), "一括作成用")
