@@ -150,6 +150,7 @@ Public Class SetteiTests
                            f.Button1.PerformClick()
                            Assert.True(Ui.WaitFor(Function() f.IsDisposed OrElse Not f.Visible), String.Join(" | ", Ui.Messages))
                        End Using
+                       Assert.DoesNotContain(Ui.Messages, Function(m) m.Contains("範囲外"))
                        Assert.True(IO.File.Exists(IO.Path.Combine(exe, "CsBill.exe.xml")))
 
                        My.MyApplication.LoadSettings(exe)
