@@ -21,12 +21,6 @@ Public Class DatabaseTests
         Return f.DS.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("備考"))).OrderBy(Function(s) s).ToArray()
     End Function
 
-    Private Shared Sub Reload(f As frmSikin)
-        Assert.True(Ui.WaitFor(Function() Not CBool(Priv.Get(f, "Progress"))))
-        Priv.Set(f, "BackgroundMode", Priv.Enum_(GetType(frmSikin), "ENUM_BACKGROUND", "GetItiran"))
-        Assert.True(Ui.WaitFor(Function() Not CBool(Priv.Get(f, "Progress")) AndAlso CBool(Priv.Get(f, "getFlag"))), "list")
-    End Sub
-
     <Fact>
     Public Sub SikinListsRowsFilteredByDateFarmerAndAccount()
         SeedFunds()
@@ -36,23 +30,23 @@ Public Class DatabaseTests
                        f.Show()
                        Keys_.Ready(f)
                        Assert.Empty(Ui.Messages)
-                       Reload(f)
+                       SikinTests.Reload(f)
                        Assert.Equal({"仕入B", "入金C", "出金D", "売上A"}, Listed(f))
 
                        f(frmSikin.ENUM_HANI.Kaisi) = New Date(2026, 11, 2)
                        f(frmSikin.ENUM_HANI.Syuryo) = New Date(2026, 11, 30)
-                       Reload(f)
+                       SikinTests.Reload(f)
                        Assert.Equal({"仕入B", "入金C"}, Listed(f))
 
                        Priv.Set(f, "ParamNouka", 101)
-                       Reload(f)
+                       SikinTests.Reload(f)
                        Assert.Equal({"入金C"}, Listed(f))
 
                        Priv.Set(f, "ParamNouka", 0)
                        f(frmSikin.ENUM_HANI.Kaisi) = Date.MinValue
                        f(frmSikin.ENUM_HANI.Syuryo) = Date.MaxValue
                        Priv.Set(f, "ParamKoza", 2)
-                       Reload(f)
+                       SikinTests.Reload(f)
                        Assert.Equal({"仕入B", "出金D"}, Listed(f))
                        Assert.Empty(Ui.Messages)
                    End Using
@@ -103,7 +97,7 @@ Public Class DatabaseTests
                        Using f As New frmSikin
                            f.Show()
                            Keys_.Ready(f)
-                           Reload(f)
+                           SikinTests.Reload(f)
                            f.BS.Position = f.DS.Tables(0).Rows.IndexOf(f.DS.Tables(0).Rows.Cast(Of DataRow).First(Function(r) CStr(r("備考")) = "売上A"))
                            Priv.Set(f, "BackgroundMode", Priv.Enum_(GetType(frmSikin), "ENUM_BACKGROUND", "UpdateFlag"))
                            Assert.True(Ui.WaitFor(Function() Ui.Messages.Any(Function(m) m.Contains("再試行して下さい")), 15000), String.Join(" | ", Ui.Messages))
