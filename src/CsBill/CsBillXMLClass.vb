@@ -65,8 +65,8 @@ Public Class CsBillXMLClass
     Private Shared ReadOnly ENCODE_UTF8N As System.Text.Encoding = New System.Text.UTF8Encoding(False)	   '## 設定ファイル文字コード(BOMなしUTF8)
 
     ''' <summary>
-    ''' Clear must run before the path is set, because Clear also blanks the path; in the other
-    ''' order the object would have no file to read or write. For example, New("C:\App") gives
+    ''' Clear runs before the path is set; it keeps a path that is already set, so a later Clear
+    ''' leaves the file path in place. For example, New("C:\App") gives
     ''' "C:\App\CsBill.exe.xml".
     ''' </summary>
     Public Sub New(ByVal fpath As String)
@@ -132,9 +132,9 @@ Public Class CsBillXMLClass
         Me.MyBank1 = ""
         Me.MyBank2 = ""
 
-        ' The path is blanked too, and only New sets it, so calling Clear on a built object leaves
-        ' it without a file path.
-        Me.filename = ""
+        ' The path is only initialised here when none is set yet; New sets it, and calling Clear
+        ' on a built object keeps its file path.
+        If Me.filename Is Nothing Then Me.filename = ""
     End Sub
 
 
@@ -325,7 +325,7 @@ Public Class CsBillXMLClass
         If System.IO.File.Exists(Me.filename) = False Then
             retc = ElreNix.DalbedexFuncClass.RetCode.NoData
         Else
-            Using fs As New System.IO.FileStream(Me.filename, IO.FileMode.Open)
+            Using fs As New System.IO.FileStream(Me.filename, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read)
                 Using r As New System.Xml.XmlTextReader(fs)
                     Try
                         Dim localName As String
