@@ -205,7 +205,7 @@ Public Class CsBillXMLClass2
         '列挙体型取得
         Dim PrintFlag_type As Type = GetType(CsBillXMLClass2.EnumPrintFlag)
 
-        Using fs As New FileStream(Me.p_strFileName, FileMode.Open)
+        Using fs As New FileStream(Me.p_strFileName, FileMode.Open, FileAccess.Read)
             Using xtr As New XmlTextReader(fs)
                 Try
                     '外部リソースを解決しない
