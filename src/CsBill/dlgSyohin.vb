@@ -133,7 +133,7 @@ Public Class dlgSyohin
                                 ' CShort matches the SmallInt parameter type.
                                 .Parameters.Add("@kub", SqlDbType.SmallInt).Value = CShort(DispKubun)
                                 If Not String.IsNullOrEmpty(lkstr) Then
-                                    .Parameters.Add("@nm", SqlDbType.VarChar, 32).Value = SQLEscapeForLike(ParamName)
+                                    .Parameters.Add("@nm", SqlDbType.VarChar).Value = SQLEscapeForLike(ParamName)
                                 End If
                             End With
                             Using da As New SqlClient.SqlDataAdapter(cm)
@@ -163,7 +163,7 @@ Public Class dlgSyohin
         End If
 
         LDGV.GridResume(False)
-        getFlag = False
+        getFlag = True
         DispCount()
 
         If Not String.IsNullOrEmpty(msg) Then
