@@ -597,9 +597,9 @@ Public Class frmKoza
                 Case ENUM_BACKGROUND.InsertCheck
                     If Not e.Result Is Nothing Then
                         Dim clsRet As CsBillException = DirectCast(e.Result, CsBillException)
-                        ' NoData here means the file is missing or has no new rows. It goes on to
-                        ' InsertData in the same way as Success.
-                        If clsRet.ResCode = DalbedexFuncClass.RetCode.Success OrElse clsRet.ResCode = DalbedexFuncClass.RetCode.NoData Then
+                        ' NoData here means the file is missing or has no new rows. It is only
+                        ' reported, and InsertData does not run.
+                        If clsRet.ResCode = DalbedexFuncClass.RetCode.Success Then
                             Me.MesLogPut(clsRet.ResCode, clsRet.LogString, clsRet.Message, desc)
                             Me.BackgroundMode = ENUM_BACKGROUND.InsertData
                             Return
