@@ -582,7 +582,7 @@ Public Class frmKozaMeisai
     Private Sub DataGridView_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles LDGV.CellClick
         Dim col As Integer = e.ColumnIndex
         Dim row As Integer = e.RowIndex
-        If (row >= 0) AndAlso (row < Me.BS.Count) Then
+        If (row >= 0) AndAlso (row < Me.BS.Count) AndAlso (Not Me.Progress) Then
             ' Only checkbox columns toggle the flag. The column is read-only, so the click itself
             ' changes nothing; the box flips in RunWorkerCompleted after the database update
             ' succeeds.
