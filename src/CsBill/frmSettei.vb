@@ -944,6 +944,8 @@ Public Class frmSettei
                                         '[data]
                                         If (Not dr.IsDBNull(0)) Then
                                             WkData = RTrim(dr.GetString(0))
+                                        Else
+                                            WkData = ""
                                         End If
                                         '[file]
                                         WkFile = RTrim(dr.GetString(1))
