@@ -75,7 +75,7 @@ Partial Public Class frmSikin
                 Syohin.Init()
             End If
             If Uriage Is Nothing = True Then
-                Uriage = New UriageClass
+                Uriage = New UriageClass(Kubun)
             Else
                 Uriage.Init(Kubun)
             End If
@@ -791,6 +791,7 @@ Partial Public Class frmSikin
             ' Defaults to cash. Kubun is a Short but takes EnumGenkin values.
             Me.Kubun = EnumGenkin.Genkin
             Me.Kingaku = 0
+            Me.KozaName = ""
         End Sub
         Public Function MemberCopy() As NyukinClass
             Dim cls As NyukinClass
@@ -802,6 +803,7 @@ Partial Public Class frmSikin
                 .KozaCode = Me.KozaCode
                 .Kubun = Me.Kubun
                 .Kingaku = Me.Kingaku
+                .KozaName = Me.KozaName
             End With
             Return cls
         End Function
