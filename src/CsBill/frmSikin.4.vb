@@ -452,6 +452,7 @@ Partial Public Class frmSikin
                         msg = "マスタメンテナンスの起動に失敗しました。"
                         act = String.Format("PMS Start Error:<{0}>{1}{2}{3}{2}", ex.GetType.ToString, ex.Message, vbCrLf, ex.StackTrace)
                     End Try
+                    prc.Dispose()
                     ' Every path above has set act by this point, so the file and parameters are
                     ' always added to the log text.
                     If act <> "" Then
