@@ -760,7 +760,7 @@ Namespace CsBill
             LabelD43.Text = noukaC.Name_Hasuu
             ' IsAzukari true shows the sales names, false shows the purchase names, matching the
             ' labels set in DispSyori_Koza.
-            If inpItiran.Koza.IsAzukari = False Then
+            If inpItiran.Koza IsNot Nothing AndAlso inpItiran.Koza.IsAzukari = False Then
                 LabelD44.Text = noukaC.Name_SiireTorihiki
                 LabelD45.Text = noukaC.Name_SiireKazei
             Else
