@@ -597,9 +597,11 @@ Partial Public Class frmSikin
                                 End Using
                                 sysMsg = String.Format("DataPut-Success({0})", tblNam)
                             Else
-                                ' An entry already linked is only logged. res stays Success, so
-                                ' the new slip is still committed.
+                                ' An entry already linked is logged and res becomes Abort, so
+                                ' the new slip is rolled back.
                                 sysMsg = String.Format("DataPut-Error({0}): 伝票Ｎｏ設定済み({1})", tblNam, pKoza.Koza.DenNo)
+                                res = RetCode.Abort
+                                msg = "伝票Ｎｏ設定済みの口座明細データが含まれているため、実行出来ません。"
                             End If
                             If Not String.IsNullOrEmpty(sysMsg) Then
                                 sysMsg = String.Format("<口座明細更新>{0}: No=[{1}], MeisaiNo=[{2}]: DenNo=[{3}]", sysMsg, pKoza.Koza.No, pKoza.Koza.MeisaiNo, pDenpyo.Uriage.No)
