@@ -424,6 +424,8 @@ Public Class frmSikiriMeisai
                 ' The printer name is kept in a field because DoWork reads it on the worker
                 ' thread.
                 actPrinter = pd.PrinterSettings.PrinterName
+            Else
+                actPrinter = Nothing
             End If
         End Using
 
