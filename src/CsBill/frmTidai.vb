@@ -1327,6 +1327,7 @@ Public Class frmTidai
                                 tidai = Me.clsTidai.Item(Me.aryNo(i) - 1) '農家データ
                                 With cmd
                                     '引数への値設定
+                                    .Parameters("@p_Ｎｏ").Value = DBNull.Value
                                     .Parameters("@p_取引先ＪＡＮ").Value = tidai.NoukaJAN '取引先ＪＡＮ
                                     .Parameters("@p_農家顧客コード").Value = tidai.NoukaCode '取引先コード
                                     .Parameters("@p_現金区分").Value = CType(tidai.SiireTorihiki, Short)
