@@ -377,6 +377,7 @@ Namespace ElreNix
                 w_Year = CInt(StrToL(B(1)))
                 w_Month = CInt(StrToL(B(2)))
                 w_Day = CInt(StrToL(B(3)))
+                If w_Year < 1 Then ret = False
                 Select Case w_Month
                     Case 1, 3, 5, 7, 8, 10, 12
                         If w_Day < 1 OrElse w_Day > 31 Then
@@ -432,7 +433,7 @@ Namespace ElreNix
                 ret = False
             End If
             If ret Then
-                If (w_Month < 1) OrElse (w_Month > 12) Then
+                If (w_Year < 1) OrElse (w_Month < 1) OrElse (w_Month > 12) Then
                     ret = False
                 End If
             End If
@@ -555,7 +556,7 @@ Namespace ElreNix
                 End Using
             End Using
             If obuf.Length > 0 Then
-                outdata = EncAES.GetString(obuf)
+                outdata = EncAES.GetString(obuf).TrimEnd(ChrW(0))
             End If
             Return outdata
         End Function
