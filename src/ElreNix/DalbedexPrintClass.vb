@@ -135,7 +135,10 @@ Namespace ElreNix
             Using fo As System.Drawing.Font = New Font(PrnFont.Name, pF)
                 ' xP is the right edge. Trailing spaces are measured, so padding spaces at the end
                 ' of dat push the text further left.
-                Dim sz As SizeF = g.MeasureString(dat, fo, New PointF(0, 0), (New StringFormat(StringFormatFlags.MeasureTrailingSpaces)))
+                Dim sz As SizeF
+                Using mFormat As New StringFormat(StringFormatFlags.MeasureTrailingSpaces)
+                    sz = g.MeasureString(dat, fo, New PointF(0, 0), mFormat)
+                End Using
                 Dim xxW As Single = sz.Width
                 Dim xxP As Single = PrnMarginLeft + PrnWidth * xP - xxW
                 Dim tH As Single = fo.GetHeight(g)
@@ -153,6 +156,7 @@ Namespace ElreNix
                         g.DrawString(dat, fo, f_Brush, strbounds, sFormat)
                     End Using
                 End If
+                sFormat.Dispose()
             End Using
         End Sub
         ''' <summary>
@@ -161,7 +165,10 @@ Namespace ElreNix
         ''' </summary>
         Friend Sub PrnStringRB(ByVal g As Graphics, ByVal xP As Single, ByVal yP As Single, ByVal pF As Integer, ByVal dat As String, Optional ByVal col As Color = Nothing)
             Using fo As System.Drawing.Font = New Font(PrnFont.Name, pF, FontStyle.Bold)
-                Dim sz As SizeF = g.MeasureString(dat, fo, New PointF(0, 0), (New StringFormat(StringFormatFlags.MeasureTrailingSpaces)))
+                Dim sz As SizeF
+                Using mFormat As New StringFormat(StringFormatFlags.MeasureTrailingSpaces)
+                    sz = g.MeasureString(dat, fo, New PointF(0, 0), mFormat)
+                End Using
                 Dim xxW As Single = sz.Width
                 Dim xxP As Single = PrnMarginLeft + PrnWidth * xP - xxW
                 Dim tH As Single = fo.GetHeight(g)
@@ -177,6 +184,7 @@ Namespace ElreNix
                         g.DrawString(dat, fo, f_Brush, strbounds, sFormat)
                     End Using
                 End If
+                sFormat.Dispose()
 
             End Using
         End Sub
@@ -245,6 +253,7 @@ Namespace ElreNix
                 Dim xxH As Single = g.MeasureString(dat, fo).Height()
 
                 Dim ln As Integer = dat.Length
+                If ln = 0 Then Exit Sub
                 Dim xdat(ln - 1) As Single
                 Dim ydat(ln - 1) As Single
                 ' A single character is centred in the box instead, since there are no gaps to
@@ -256,7 +265,7 @@ Namespace ElreNix
                     ' The spare width is split into ln - 1 gaps. Example: "ABC" 40 wide across a
                     ' span of 100 gives two gaps of 30.
                     Dim wid As Single = ((xxPe - xxPs) - xxW) / (ln - 1)
-                    Dim hei As Single = ((yyPe - yyPs) - xxH) / (ln - 1)
+                    Dim hei As Single = ((yyPe - yyPs) - xxH * (ln - 1)) / (ln - 1)
                     xdat(0) = xxPs
                     ydat(0) = yyPs
 
@@ -441,6 +450,7 @@ Namespace ElreNix
                 ' The label is the symbol value as two digits in a half-size font, placed 40 * z /
                 ' 9 below the top of the bars.
                 g.DrawString(t, w, PBRUSH, xP, yP + ((40 * z) / 9))
+                w.Dispose()
             End If
             For i = 0 To 6
                 ' Only even columns paint. Odd columns just advance the position, leaving a space.
