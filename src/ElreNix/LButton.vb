@@ -18,8 +18,8 @@ Namespace ElreNix
                 MyBase.ForeColor = value
                 ' Only the first non-empty colour ever assigned is kept as the colour restored on
                 ' leave. Later assignments change the display but not that stored colour. If
-                ' OnEnter makes the first assignment, the active colour becomes the restored one
-                ' too.
+                ' none was assigned, OnEnter stores the current colour before applying the
+                ' active one.
                 If Not Me._NonActiveForeColor.Equals(System.Drawing.Color.Empty) Then
                 ElseIf Me._NonActiveForeColor.Equals(System.Drawing.Color.Empty) Then
                     Me._NonActiveForeColor = value
@@ -88,9 +88,11 @@ Namespace ElreNix
             ' The base call runs first, so Enter handlers still see the resting colours.
             MyBase.OnEnter(e)
             If Not Me._ActiveForeColor.Equals(System.Drawing.Color.Empty) Then
+                If Me._NonActiveForeColor.Equals(System.Drawing.Color.Empty) Then Me._NonActiveForeColor = MyBase.ForeColor
                 Me.ForeColor = Me._ActiveForeColor
             End If
             If Not Me._ActiveBackColor.Equals(System.Drawing.Color.Empty) Then
+                If Me._NonActiveBackColor.Equals(System.Drawing.Color.Empty) Then Me._NonActiveBackColor = MyBase.BackColor
                 Me.BackColor = Me._ActiveBackColor
             End If
         End Sub
