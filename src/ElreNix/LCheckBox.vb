@@ -213,7 +213,7 @@ Public Class LCheckBox
     Protected Overrides Sub OnCheckedChanged(ByVal e As System.EventArgs)
 
         '排他選択者があればそのCheck値を外す
-        If Me.Exclusive And Me.Checked Then
+        If Me.Exclusive And Me.Checked AndAlso Me.Parent IsNot Nothing Then
             ' Only siblings under the same Parent that are LCheckBox with Exclusive True are
             ' cleared. Other check boxes keep their state. Unchecking this box re-checks nothing,
             ' so a group may end with none checked.
