@@ -113,11 +113,11 @@ Public Class LComboBox
             ' This finds the first item whose Data Equals objVal. Nothing or no match selects -1.
             ' Boxed types must match: Integer 1 does not equal Long 1.
             Me.SelIndex = -1
-            If Not objVal Is Nothing Then
+            If Not objVal Is Nothing AndAlso Me.DataSource IsNot Nothing Then
                 With Me.DataSource
                     Dim i As Integer
                     For i = 0 To .Count - 1
-                        If .Item(i).Data.Equals(objVal) Then
+                        If Object.Equals(.Item(i).Data, objVal) Then
                             Me.SelIndex = i
                             Exit For
                         End If
