@@ -79,6 +79,7 @@ Public Class LDateTimePicker
         Set(ByVal value As String)
             _customFormat = value
             Me.SetFormat()
+            If Me._isNULL Then Call Me.SetToNullValue()
         End Set
     End Property
     Public Property Format() As DateTimePickerFormat
@@ -88,6 +89,7 @@ Public Class LDateTimePicker
         Set(ByVal Value As DateTimePickerFormat)
             _format = Value
             Me.SetFormat()
+            If Me._isNULL Then Call Me.SetToNullValue()
             Me.OnFormatChanged(EventArgs.Empty)
         End Set
     End Property
@@ -114,8 +116,15 @@ Public Class LDateTimePicker
             Else
                 dt = CType(Value, DateTime)
                 '値が設定されたら表示形式を変えてからValueへ設定
-                Call Me.SetToDateTimeValue()
-                MyBase.Value = dt
+                If Me._isNULL Then
+                    Call Me.SetFormat()
+                    Me._isNULL = False
+                End If
+                If MyBase.Value = dt Then
+                    Call Me.OnValueChanged(EventArgs.Empty)
+                Else
+                    MyBase.Value = dt
+                End If
             End If
         End Set
     End Property
@@ -245,7 +254,7 @@ Public Class LDateTimePicker
             'Bitmapを透過色で描画する
             Using g As Graphics = Graphics.FromImage(bmp)
                 'ImageAttributesのインスタンスを作成する
-                Dim imgAttr As New Imaging.ImageAttributes()
+                Using imgAttr As New Imaging.ImageAttributes()
                 'ColorMapを作成し、設定する !ウィンドウ背景色を空コントロールの背景色に置き換える
                 Dim mp As New Imaging.ColorMap()
                 ' Only pixels exactly equal to SystemColors.Window take the back color. Every
@@ -258,6 +267,7 @@ Public Class LDateTimePicker
                 g.DrawImage(bmp, rctBitmap, _
                     0, 0, bmp.Width, bmp.Height, _
                     GraphicsUnit.Pixel, imgAttr)
+                End Using
             End Using
 
             '[クライアント領域]−[ボーダー幅]分ずらす
