@@ -19,6 +19,9 @@ Public Class LReadonlyDataGridView
     Protected _LabelActiveBackColor As Color
     Protected _LabelNonActiveBackColor As Color
 
+    ' Column header font created by OnEnter or OnLeave; released when it is replaced.
+    Private _HeaderFont As Font
+
     Public Sub New()
         MyBase.New()
         InitializeComponent()
@@ -109,7 +112,7 @@ Public Class LReadonlyDataGridView
     <Browsable(False), EditorBrowsable(EditorBrowsableState.Never), DesignOnly(True)> _
     Public Shadows ReadOnly Property AllowUserToAddRows() As Boolean
         Get
-            Return MyBase.AllowUserToDeleteRows
+            Return MyBase.AllowUserToAddRows
         End Get
     End Property
 
@@ -154,6 +157,8 @@ Public Class LReadonlyDataGridView
         Dim fnt As Font = ColumnHeadersDefaultCellStyle.Font
         Dim newfnt As Font = New Font(fnt, FontStyle.Bold)
         ColumnHeadersDefaultCellStyle.Font = newfnt
+        If fnt IsNot Nothing AndAlso fnt Is _HeaderFont Then fnt.Dispose()
+        _HeaderFont = newfnt
 
         If TitleLabel IsNot Nothing Then
             If Not LabelActiveBackColor.Equals(Color.Empty) Then
@@ -174,6 +179,8 @@ Public Class LReadonlyDataGridView
         Dim fnt As Font = ColumnHeadersDefaultCellStyle.Font
         Dim newfnt As Font = New Font(fnt, FontStyle.Regular)
         ColumnHeadersDefaultCellStyle.Font = newfnt
+        If fnt IsNot Nothing AndAlso fnt Is _HeaderFont Then fnt.Dispose()
+        _HeaderFont = newfnt
 
         If TitleLabel IsNot Nothing Then
             If Not LabelNonActiveBackColor.Equals(Color.Empty) Then
@@ -184,13 +191,14 @@ Public Class LReadonlyDataGridView
 
     ''' <summary>
     ''' In the designer, the background colour set by the developer becomes the colour shown when
-    ''' the grid does not have focus. This is skipped at run time, where OnEnter and OnLeave change
-    ''' BackgroundColor and would otherwise overwrite the stored colour.
+    ''' the grid does not have focus. At run time this applies only before the control is created
+    ''' (the form's setup code); afterwards OnEnter and OnLeave change BackgroundColor and would
+    ''' otherwise overwrite the stored colour.
     ''' </summary>
     Protected Overrides Sub OnBackgroundColorChanged(ByVal e As System.EventArgs)
         MyBase.OnBackgroundColorChanged(e)
 
-        If Me.DesignMode Then
+        If Me.DesignMode OrElse Not Me.Created Then
             _NonActiveBackColor = BackgroundColor
         End If
     End Sub
