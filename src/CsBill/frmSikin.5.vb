@@ -322,11 +322,11 @@ Partial Public Class frmSikin
                 Dim targetRow As DataRow = DirectCast(DirectCast(BS.Item(row), DataRowView).Row, DataRow)
                 If targetRow Is Nothing Then Exit Sub
                 ' Column 0 only flips 対象 in memory. Every other checkbox column goes through the
-                ' UpdateFlag background mode instead.
+                ' UpdateFlag background mode instead, unless a job is still running.
                 If col = 0 Then
                     Dim itm As Boolean = CBool(targetRow.Item("対象"))
                     targetRow.Item("対象") = Not itm
-                Else
+                ElseIf Not Progress Then
                     BackgroundMode = ENUM_BACKGROUND.UpdateFlag
                 End If
             End If
