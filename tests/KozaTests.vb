@@ -76,6 +76,8 @@ Public Class KozaTests
 
                        Import(f, file, "二度目")
                        Assert.Equal(5, CInt(StandIn.Scalar("select count(*) from [T04_口座明細];")))
+                       ' every line already stored: no empty import is kept
+                       Assert.Equal(1, CInt(StandIn.Scalar("select count(*) from [T03_口座];")))
 
                        Ui.Messages.Clear()
                        Dim d = Import(f, "", "ファイルなし")
@@ -196,6 +198,12 @@ Public Class KozaTests
                        Keys_.Press(f, f.Button2)
                        Dim sale = CInt(StandIn.Scalar("select [Ｎｏ] from [T01_売上] where [農家顧客コード]=101 and [商品コード]=1 and [数量]=2;"))
                        Assert.Equal(sale, CInt(StandIn.Scalar("select [伝票Ｎｏ] from [T04_口座明細] where [摘要]=N'売上にする';")))
+                       ' a line that already has its slip makes no second sale
+                       SikinTests.Tick(f, "売上にする")
+                       Keys_.Press(f, f.Button2)
+                       Assert.Contains("伝票Ｎｏ設定済みの口座明細データが含まれているため、実行出来ません。", Ui.Messages)
+                       Assert.Equal(1, CInt(StandIn.Scalar("select count(*) from [T01_売上];")))
+                       SikinTests.Tick(f, "売上にする")
 
                        ' paid up to today for 佐藤: the purchase is refused
                        StandIn.Exec("insert into [T12_支払] ([Ｎｏ],[農家顧客コード],[開始日],[終了日]) values (1,102,@p0,@p1);", Today.AddMonths(-1), Today)
