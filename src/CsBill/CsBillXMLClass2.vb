@@ -42,8 +42,8 @@ Public Class CsBillXMLClass2
 
     ''' <summary>コンストラクタ</summary>
     Public Sub New(ByVal strFilePath As String)
-        ' Clear also blanks the path, so the path is set after it. Calling Clear later leaves Read
-        ' and Write without a file name.
+        ' Clear only initialises a path that is not set yet, so calling Clear later keeps the file
+        ' name for Read and Write.
         Me.Clear()    'まずは初期化
         Me.p_strFileName = Path.Combine(strFilePath, CsBillXMLClass2.pc_strConfigName)    '設定ファイルへのフルパスを自動設定
     End Sub
@@ -108,7 +108,7 @@ Public Class CsBillXMLClass2
         Me.NoTourokuPrintFlag = CsBillXMLClass2.EnumPrintFlag.NoPrint
 
 
-        Me.p_strFileName = ""
+        If Me.p_strFileName Is Nothing Then Me.p_strFileName = ""
 
     End Sub
 
